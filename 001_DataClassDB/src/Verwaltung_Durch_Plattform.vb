@@ -1,0 +1,188 @@
+Imports System.Data.SqlClient
+Imports _DataClass.IClassIntegration
+
+
+''' <summary>
+''' Links an administering unit (iVerwaltung_DurchNr) to a platform (iPlattformNr). Every write sets
+''' iMutierer to the current Mitarbeiternr and stamps daMutiert_am.
+''' </summary>
+Public Class Verwaltung_Durch_Plattform
+	Inherits clsVerwaltung_Durch_Plattform
+	Public daten As New DataTable
+	Public Neuer_Datensatz As Boolean = False
+	Public Mitarbeiterdaten As New DataTable
+	Private mMutierer As String
+	''' <summary> Mutierer als Text für Anzeige </summary>
+	Public Property MutiererText As String
+		Get
+			Return mMutierer
+		End Get
+		Set(ByVal value As String)
+			mMutierer = value
+		End Set
+	End Property
+
+	Public Sub Dispose()
+		MyBase.Dispose()
+		Try
+
+		Catch ex As Exception
+
+		End Try
+
+	End Sub
+	''' <summary>
+	''' Get Mutierdaten
+	''' </summary>
+	''' <returns>string</returns>
+	''' <remarks>Mutierer bestehend aus NAME, VORNAME, TGNUMMER</remarks>
+	Public Function Get_Mutierer(ByVal nr As Integer) As String
+		' Returns "{nr}" when no employee row is found, e.g. nr 7 gives "{7}"; otherwise it
+		' returns "Name Vorname, Tgnummer".
+		Dim ds As DataTable
+		Dim clMitarbeiter As New DB.clsMitarbeiter
+		ds = New DataTable
+		clMitarbeiter.cpMainConnectionProvider = conn
+		With clMitarbeiter
+			.iMitarbeiternr = nr
+			ds = .SelectOne
+			If ds.Rows.Count = 0 Then
+				Get_Mutierer = "{" & nr.ToString & "}"
+			Else
+				Get_Mutierer = .sName.ToString & " " & .sVorname.ToString & ", " & .sTgnummer.ToString
+			End If
+		End With
+		clMitarbeiter.Dispose()
+		ds.Dispose()
+	End Function
+	Public Function Get_Data(ByVal Nr As Integer)
+		Me.cpMainConnectionProvider = conn
+
+		Me.iVerwaltung_Durch_PlattformNr = Nr
+		conn.OpenConnection()
+		Me.daten = Me.SelectOne
+		conn.CloseConnection(True)
+		Try
+
+		Catch ex As Exception
+
+		End Try
+		MutiererText = Get_Mutierer(Me.iMutierer.Value)
+	End Function
+	Public Function Save_Data() As Integer
+		Me.cpMainConnectionProvider = conn
+
+		Me.iMutierer = Mitarbeiternr
+		Me.daMutiert_am = Now()
+		conn.OpenConnection()
+		Me.Update()
+		conn.CloseConnection(True)
+		Neuer_Datensatz = False
+	End Function
+	''' <summary>
+	''' With Basenr 0 the values already loaded are copied. The key drawn for this table name is
+	''' also the return value.
+	''' </summary>
+	Public Function Create_Copy(Optional Basenr As Integer = 0) As Integer
+		If Basenr <> 0 Then
+			Get_Data(Basenr)
+		End If
+		Dim lng As Long
+		Dim clKey As New DB.clsMyKey_Tabelle
+		clKey.cpMainConnectionProvider = conn
+		lng = clKey.get_dbkey("Verwaltung_Durch_Plattform")
+		clKey.Dispose()
+		Me.cpMainConnectionProvider = conn
+
+		Me.iPlattformNr = lng
+		Me.daErstellt_am = Now()
+		Me.daMutiert_am = Now()
+		Me.iMutierer = Mitarbeiternr
+		conn.OpenConnection()
+		Me.Insert()
+		conn.CloseConnection(True)
+		Neuer_Datensatz = True
+
+		Return lng
+	End Function
+
+	''' <summary>
+	''' Soft delete: with Basenr 0 the record already loaded is used. Returns 0, as no value is set.
+	''' </summary>
+	Public Function Delete_Data(Optional Basenr As Integer = 0) As Integer
+		If Basenr <> 0 Then
+			Get_Data(Basenr)
+		End If
+		' An inactive record is not written again, so its editor and timestamp stay as they were.
+		If Me.bAktiv.Value = False Then
+			Exit Function
+		End If
+		Me.cpMainConnectionProvider = conn
+
+		Me.bAktiv = 0
+		Me.daMutiert_am = Now()
+		Me.iMutierer = Mitarbeiternr
+		conn.OpenConnection()
+		Me.Update()
+		conn.CloseConnection(True)
+		Neuer_Datensatz = False
+
+	End Function
+	''' <summary>
+	''' Removes the row through the base class, unlike Delete_Data, which only clears bAktiv.
+	''' </summary>
+	Public Function Delete(Optional Basenr As Integer = 0) As Integer
+		If Basenr <> 0 Then
+			Get_Data(Basenr)
+		End If
+		Me.cpMainConnectionProvider = conn
+
+		conn.OpenConnection()
+		MyBase.Delete()
+		conn.CloseConnection(True)
+		Neuer_Datensatz = False
+	End Function
+    ''' <summary>
+    ''' Einfügen aktuellen Benutzerdatensatz
+    ''' </summary>
+    ''' <returns>Integer</returns>
+	Public Function Add_New() As Integer
+		iPlattformNr = 0
+		iVerwaltung_DurchNr = 0
+		sBeschreibung = ""
+		iSequenz = 1
+		bAktiv = True
+		daErstellt_am = Now()
+		daMutiert_am = Now()
+		iMutierer = Mitarbeiternr
+		Me.cpMainConnectionProvider = conn
+
+		' A failed insert is only shown in a message box. The flag and the return below still run.
+		Try
+			conn.OpenConnection()
+			Me.Insert()
+			conn.CloseConnection(True)
+		Catch ex As Exception
+				MsgBox(ex.Message)
+		End Try
+		Neuer_Datensatz = True
+		Return iVerwaltung_Durch_PlattformNr.Value
+	End Function
+
+	Public Sub Set_ObjektNr1(ByVal Keyvalue As Integer)
+		Me.iVerwaltung_DurchNr = Keyvalue
+	End Sub
+
+	Public Sub Set_ObjektNr2(ByVal keyvalue As Integer)
+		Me.iPlattformNr = keyvalue
+	End Sub
+
+	Public Sub Set_KeyField(ByVal keyvalue As Integer)
+		Me.iVerwaltung_Durch_PlattformNr = keyvalue
+	End Sub
+
+	Public Function Get_KeyValue() As Integer
+		Return Me.iVerwaltung_Durch_PlattformNr.Value
+	End Function
+
+End Class

@@ -1,0 +1,243 @@
+''' <summary>
+''' Links a management record (iVerwaltung_MitNr) to a platform (iPlattformNr). Every write stamps
+''' Mitarbeiternr and the current time.
+''' </summary>
+Public Class Verwaltung_Mit_Plattform
+    Inherits DB.clsVerwaltung_Mit_Plattform
+
+
+    Public daten As New DataTable
+    Public Neuer_Datensatz As Boolean = False
+
+    Public Mitarbeiterdaten As New DataTable
+
+
+    Private mMutierer As String
+    Property MutiererText() As String
+        Get
+            Return mMutierer
+        End Get
+        Set(ByVal value As String)
+            mMutierer = value
+        End Set
+    End Property
+
+    Sub Dispose()
+
+        MyBase.Dispose()
+
+        Try
+
+
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Gives "Name Vorname, Tgnummer" for employee nr, or the number in braces when no row exists,
+    ''' so 15 gives "{15}".
+    ''' </summary>
+    Function Get_Mutierer(ByVal nr As Integer) As String
+
+
+        Dim dt As New DataTable
+        Dim Mitarbeiter As New DB.clsMitarbeiter 'Neue Klasse aufrufen
+        dt = New DataTable
+        Mitarbeiter.cpMainConnectionProvider = conn
+
+        With Mitarbeiter
+            .iMitarbeiternr = nr
+            dt = Mitarbeiter.SelectOne()
+
+
+            If dt.Rows.Count = 0 Then
+                Get_Mutierer = "{" & nr.ToString & "}"
+
+            Else
+
+                Get_Mutierer = .sName.ToString & " " & .sVorname.ToString & ", " & .sTgnummer.ToString
+
+            End If
+
+        End With
+        Mitarbeiter.Dispose()
+        dt.Dispose()
+
+    End Function
+
+    Function Get_Data(Nr As Integer)
+        cpMainConnectionProvider = conn
+
+
+        With Me
+            .iVerwaltung_Mit_PlattformNr = Nr
+
+
+            conn.OpenConnection()
+            daten = SelectOne()
+            conn.CloseConnection(True)
+        End With
+
+        Try
+
+        Catch ex As Exception
+
+        End Try
+
+        ' Runs after the load because iMutierer comes from SelectOne.
+        MutiererText = Get_Mutierer(iMutierer.Value)
+
+    End Function
+
+
+    Function Save_Data() As Integer
+        cpMainConnectionProvider = conn
+
+        With Me
+            ' Stamped before Update, so each save records the editor and the time.
+            .iMutierer = Mitarbeiternr
+            .daMutiert_am = Now
+            conn.OpenConnection()
+            Update()
+            conn.CloseConnection(True)
+
+            Neuer_Datensatz = False
+
+        End With
+
+    End Function
+
+    Function Create_Copy(Optional Basenr As Integer = 0) As Integer
+        ' When Basenr is 0, the currently loaded record is what gets copied.
+        If Basenr <> 0 Then
+            Get_Data(Basenr)
+        End If
+
+        Dim MyKey As New DB.clsMyKey_Tabelle
+        MyKey.cpMainConnectionProvider = conn
+        ' The new number comes from the key table under the name "Verwaltung_Mit_Plattform".
+        Dim nr As Long = MyKey.get_dbkey("Verwaltung_Mit_Plattform")
+
+        MyKey.Dispose()
+        cpMainConnectionProvider = conn
+
+        With Me
+            .iPlattformNr = nr
+            .daErstellt_am = DateAndTime.Now
+            .daMutiert_am = Now
+            .iMutierer = Mitarbeiternr
+
+            conn.OpenConnection()
+            Insert()
+            conn.CloseConnection(True)
+
+            Neuer_Datensatz = True
+        End With
+
+        Return nr
+    End Function
+
+    Function Delete_Data(Optional Basenr As Integer = 0) As Integer
+        If Basenr <> 0 Then
+            Get_Data(Basenr)
+        End If
+
+        With Me
+            ' Already inactive records are skipped, with no write and no new change stamp.
+            If Not .bAktiv.Value Then Exit Function
+            cpMainConnectionProvider = conn
+
+            ' Soft delete: the row remains and is only flagged inactive.
+            .bAktiv = False 'läuschen
+            .daMutiert_am = Now
+            .iMutierer = Mitarbeiternr
+
+            conn.OpenConnection()
+            Update()
+            conn.CloseConnection(True)
+
+            Neuer_Datensatz = False
+        End With
+
+    End Function
+
+
+    Function Delete(Optional Basenr As Integer = 0) As Integer
+        If Basenr <> 0 Then
+            Get_Data(Basenr)
+        End If
+        cpMainConnectionProvider = conn
+
+        With Me
+            conn.OpenConnection()
+            ' Deletes the row physically, unlike Delete_Data.
+            MyBase.Delete()
+
+            conn.CloseConnection(True)
+        End With
+        Neuer_Datensatz = False
+
+    End Function
+
+
+    Function Add_New() As Integer
+
+        With Me
+            .iPlattformNr = 0
+            .iVerwaltung_MitNr = 0
+
+            .sBeschreibung = ""
+            .iSequenz = 1
+            .bAktiv = True
+
+            .daErstellt_am = Now
+            .daMutiert_am = Now
+            .iMutierer = Mitarbeiternr
+
+            cpMainConnectionProvider = conn
+
+
+            ' Any insert failure only shows a message box. The flag below is still set to True.
+            Try
+
+                conn.OpenConnection()
+                Insert()
+                conn.CloseConnection(True)
+
+
+            Catch ex As Exception
+                MsgBox(ex.Message)
+
+            End Try
+
+            Neuer_Datensatz = True
+
+        End With
+        ' Returns the key held by the base class after Insert; nothing in this method sets it.
+        Return iVerwaltung_Mit_PlattformNr.Value
+
+    End Function
+
+    Sub Set_ObjektNr1(ByVal Keyvalue As Integer)
+
+        With Me
+            .iVerwaltung_MitNr = Keyvalue
+        End With
+
+    End Sub
+    Sub Set_ObjektNr2(ByVal keyvalue As Integer)
+        With Me
+            .iPlattformNr = keyvalue
+        End With
+    End Sub
+    Sub Set_KeyField(ByVal keyvalue As Integer)
+        With Me
+            .iVerwaltung_Mit_PlattformNr = keyvalue
+        End With
+    End Sub
+    Function Get_KeyValue() As Integer
+        Return iVerwaltung_Mit_PlattformNr.Value
+    End Function
+
+End Class

@@ -1,0 +1,6 @@
+Namespace DB
+Public Class clsMyKey_Tabelle
+    Inherits clsKey_tabelle
+
+End Class
+End Namespace

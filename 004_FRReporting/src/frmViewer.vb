@@ -1,0 +1,2 @@
+Public Class frmViewer
+End Class

@@ -1,0 +1,3 @@
+Public Class sample
+
+End Class

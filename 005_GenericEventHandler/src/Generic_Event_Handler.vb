@@ -1,0 +1,47 @@
+Imports System.Collections.ObjectModel
+''' <summary>
+''' Each Fire method raises its event synchronously on the caller's thread, and handlers run in
+''' subscription order. An exception thrown by a handler reaches the caller and skips later
+''' handlers. Raising an event with no subscribers does nothing.
+''' </summary>
+Public Class Generic_Event_Handler
+    Event Berechtigungen_TreeStruktur_Droped()
+    Event MainObject_Saved(ByVal Keyvalue As Integer, ByVal parentid As Integer)
+    Event Strucktur_Changed(ByVal keyvalue As Integer)
+    Event MainObject_Deleted(ByVal keyvalue As Integer, ByVal keyvalueparent As Integer)
+    Event MainObject_Created(ByVal Keyvalue As Integer, Byval Parentid as integer , ByVal parentform As Object)
+    Event Export_Vorbereiten_Clicked(ByVal Type As String, ByVal Bezeichnung As String, ByVal Keyvalue As String)
+    Public Datacolleation As New Collection
+
+    Public Function Fire_Berechtigungen_TreeStruktur_Droped()
+        RaiseEvent Berechtigungen_TreeStruktur_Droped()
+    End Function
+
+    Public Function Fire_MainObject_Saved(ByVal Keyvalue As Integer, ByVal Parentid As Integer)
+        RaiseEvent MainObject_Saved(Keyvalue, Parentid)
+    End Function
+
+    ''' <summary>
+    ''' Subscribers receive -1 when the caller gives no key.
+    ''' </summary>
+    Public Function Fire_Struktur_Changed(Optional ByVal keyvalue As Integer = -1)
+        RaiseEvent Strucktur_Changed(keyvalue)
+    End Function
+
+    Public Function Fire_MainObjectDeleted(ByVal Keyvalue As Integer, ByVal keyvalueparent As Integer)
+        RaiseEvent MainObject_Deleted(Keyvalue, keyvalueparent)
+    End Function
+
+    Public Function Fire_MainObject_Created(ByVal Keyvalue As Integer,ByVal Parentid as integer, ByVal parentform As Object)
+        RaiseEvent MainObject_Created(Keyvalue,Parentid, parentform)
+    End Function
+
+    ''' <summary>
+    ''' The key is passed on as a String here, unlike the Integer keys of the other events.
+    ''' </summary>
+    Public Function Fire_Export_Vorbereiten_Clicked(ByVal Type As String, ByVal Bezeichnung As String, ByVal keyvalue As String)
+        RaiseEvent Export_Vorbereiten_Clicked(Type, Bezeichnung, keyvalue)
+    End Function
+
+
+End Class
