@@ -1,7 +1,6 @@
 Option Explicit On
 Imports System.Data
 Imports System.Data.SqlClient
-Imports System.Data.SqlClient.SqlParameter
 Imports System.Data.SqlTypes
 
 ''' <summary>

@@ -1,6 +1,5 @@
 Imports System.Data.SqlTypes
 
-Namespace DB
 ''' <summary>
 ''' Adds get_dbkey on top of clsKey_tabelle, reusing its connection members.
 ''' </summary>
@@ -95,5 +94,3 @@ Public Class clsMyKey_Tabelle
     End Function
 
 End Class
-
-End Namespace

@@ -1,0 +1,35 @@
+-- The configuration rows the program needs to start and work; no demo data.
+insert into applikation values (1, true, '/tmp/quavovik', 'EXT');
+insert into mitarbeiter values (1, 'Administrator', 'QUAVOVIK', 'admin');
+
+-- Objekt rows in Struktur_Selectiontype order; DBOBject is the 001 class CreateNew makes.
+insert into objekt (objektnr, bezeichnung, beschreibung, erstellt_am, mutiert_am, mutierer, dbobject) values
+  (0, 'Berechtigung', 'Selektion Berechtigung', now(), now(), 1, '_DataClass.DB.Berechtigung'),
+  (1, 'Organisation', 'Selektion Organisation', now(), now(), 1, '_DataClass.DB.Funktionstelle'),
+  (2, 'Personal', 'Selektion Personal', now(), now(), 1, '_DataClass.DB.Personal'),
+  (3, 'Plattform', 'Selektion Plattform', now(), now(), 1, '_DataClass.DB.Plattform'),
+  (4, 'Server', 'Selektion Server', now(), now(), 1, '_DataClass.DB.Server'),
+  (5, 'Verwaltung durch', 'Selektion Verwaltung durch', now(), now(), 1, '_DataClass.DB.VerwaltungDurch'),
+  (6, 'Verwaltung mit', 'Selektion Verwaltung mit', now(), now(), 1, '_DataClass.DB.VerwaltungMit');
+
+-- A node of type Objekt1 dropped on a record of type Objekt2 makes an Objektname relation;
+-- Key_Umdrehen where the relation class names the two types the other way round.
+insert into objektbeziehung (objekt_beziehungnr, objekt1, objekt2, erstellt_am, mutiert_am, mutierer, objektname, key_umdrehen)
+select nextval('dbkey_seq'), o1, o2, now(), now(), 1, n, u from (values
+  (0, 3, 'Berechtigung_Plattform', false), (3, 0, 'Plattform_Berechtigung', false),
+  (0, 4, 'Berechtigung_Server', false), (4, 0, 'Berechtigung_Server', true),
+  (3, 4, 'Plattform_Server', false), (4, 3, 'Plattform_Server', true),
+  (2, 0, 'Personal_Berechtigung', false), (0, 2, 'Personal_Berechtigung', true),
+  (2, 1, 'Personal_FunktionStelle', false), (1, 2, 'Personal_FunktionStelle', true),
+  (2, 3, 'Personal_Plattform', false), (3, 2, 'Personal_Plattform', true),
+  (2, 4, 'Personal_Server', false), (4, 2, 'Personal_Server', true),
+  (1, 0, 'FunktionStelle_Berechtigung', false), (0, 1, 'FunktionStelle_Berechtigung', true),
+  (1, 3, 'FunktionStelle_Plattform', false), (3, 1, 'FunktionStelle_Plattform', true),
+  (1, 4, 'FunktionStelle_Server', false), (4, 1, 'FunktionStelle_Server', true),
+  (5, 0, 'Verwaltung_Durch_Berechtigung', false), (0, 5, 'Verwaltung_Durch_Berechtigung', true),
+  (5, 3, 'Verwaltung_Durch_Plattform', false), (3, 5, 'Verwaltung_Durch_Plattform', true),
+  (5, 4, 'Verwaltung_Durch_Server', false), (4, 5, 'Verwaltung_Durch_Server', true),
+  (6, 0, 'Verwaltung_Mit_Berechtigung', false), (0, 6, 'Verwaltung_Mit_Berechtigung', true),
+  (6, 1, 'Verwaltung_Mit_FunktionStelle', false), (1, 6, 'Verwaltung_Mit_FunktionStelle', true),
+  (6, 3, 'Verwaltung_Mit_Plattform', false), (3, 6, 'Verwaltung_Mit_Plattform', true),
+  (6, 4, 'Verwaltung_Mit_Server', false), (4, 6, 'Verwaltung_Mit_Server', true)) r(o1, o2, n, u);
