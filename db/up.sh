@@ -12,7 +12,7 @@ runuser -u postgres -- psql -Atc "select 1 from pg_database where datname = '$db
 [ -f "$pidfile" ] && kill "$(cat "$pidfile")" 2>/dev/null && sleep 0.5 || true
 dotnet build -nologo -v q -clp:ErrorsOnly "$here/../stubs/SqlServer/SqlServer.vbproj" -o "$here/../stubs/SqlServer/bin/out"
 dotnet "$here/../stubs/SqlServer/bin/out/SqlServer.dll" "$port" \
-  "Host=127.0.0.1;Username=quavovik;Password=quavovik;Database=$db" > "/tmp/quavovik-sqlserver-$port.log" 2>&1 &
+  "Host=127.0.0.1;Username=quavovik;Password=quavovik;Database=$db;Include Error Detail=true" > "/tmp/quavovik-sqlserver-$port.log" 2>&1 &
 echo $! > "$pidfile"
 for i in $(seq 1 50); do (echo > "/dev/tcp/127.0.0.1/$port") 2>/dev/null && exit 0; sleep 0.2; done
 echo "SQL Server stand-in did not start:" >&2; cat "/tmp/quavovik-sqlserver-$port.log" >&2; exit 1

@@ -77,7 +77,7 @@ Public Class Berechtigung_Plattform
 		Dim NewNr = w.get_dbkey("Berechtigung_Plattform")
 		w.Dispose()
 		cpMainConnectionProvider = Globals.conn
-		Me.iBerechtigungNr = CInt(NewNr)
+		Me.iBerechtigung_PlattformNr = CInt(NewNr)
 		Me.daErstellt_am = Now
 		Me.daMutiert_am = Now
 		Me.iMutierer = Globals.Mitarbeiternr

@@ -82,7 +82,7 @@ Public Class Berechtigung_Server
         Dim NewNr = w.get_dbkey("Berechtigung_Server")
         w.Dispose()
         cpMainConnectionProvider = Globals.conn
-        Me.iBerechtigungNr = CInt(NewNr)
+        Me.iBerechtigung_ServerNr = CInt(NewNr)
         Me.daErstellt_am = Now
         Me.daMutiert_am = Now
         Me.iMutierer = Globals.Mitarbeiternr

@@ -125,7 +125,7 @@ Public Class FunktionStelle_Berechtigung
         'Load new data to Class
         With Me
 
-            .iBerechtigungNr = nkey
+            .iFunktionstelle_BerechtigungNr = nkey
             .daErstellt_am = Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr

@@ -114,7 +114,7 @@ Public Class FunktionStelle_Server
         'Daten einer Kopie mappen
         Me.cpMainConnectionProvider = Globals.conn
         With Me
-            .iServerNr = key
+            .iFunktionstelle_ServerNr = key
             ' The creation time is reset so the copy has its own creation time, not the source's.
             .daErstellt_am = Now
             .daMutiert_am = Now

@@ -74,7 +74,7 @@ Public Class Personal_Berechtigung
     mys.Dispose()
 
     cpMainConnectionProvider = conn
-    Me.iBerechtigungNr = key
+    Me.iPersonal_BerechtigungNr = key
     Me.daErstellt_am = Now
     Me.daMutiert_am = Now
     Me.iMutierer = Mitarbeiternr

@@ -120,7 +120,7 @@ Public Class Personal_FunktionStelle
 
         cpMainConnectionProvider = conn
         With Me
-            .iFunktionStelleNr = MyKey
+            .iPersonal_FunktionStelleNr = MyKey
             .daErstellt_am = Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr

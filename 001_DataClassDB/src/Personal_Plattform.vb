@@ -117,7 +117,7 @@ Public Class Personal_Plattform
 
         cpMainConnectionProvider = conn
         With Me
-            .iPlattformNr = MyKey
+            .iPersonal_PlattformNr = MyKey
             .daErstellt_am = Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr

@@ -117,7 +117,7 @@ Public Class Personal_Server
 
         cpMainConnectionProvider = conn
         With Me
-            .iServerNr = MyKey
+            .iPersonal_ServerNr = MyKey
             .daErstellt_am = Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr

@@ -89,7 +89,7 @@ Public Class Plattform_Berechtigung
         selbstkey.Dispose()
         Me.cpMainConnectionProvider = conn
         ' CInt throws OverflowException if the issued key is above Int32.MaxValue.
-        Me.iBerechtigungNr = New SqlTypes.SqlInt32(CInt(newkeynr))
+        Me.iPlattform_BerechtigungNr = New SqlTypes.SqlInt32(CInt(newkeynr))
         ' Both dates are reset so the copy does not keep the source record's timestamps.
         Me.daErstellt_am = New SqlTypes.SqlDateTime(Now)
         Me.daMutiert_am = New SqlTypes.SqlDateTime(Now)

@@ -88,7 +88,7 @@ Public Class Plattform_Server
         selbstkey.Dispose()
         Me.cpMainConnectionProvider = conn
         ' CInt throws OverflowException if the issued key is above Int32.MaxValue.
-        Me.iServerNr = New SqlTypes.SqlInt32(CInt(newkeynr))
+        Me.iPlattform_ServerNr = New SqlTypes.SqlInt32(CInt(newkeynr))
         ' Both dates are reset so the copy does not keep the source record's timestamps.
         Me.daErstellt_am = New SqlTypes.SqlDateTime(Now)
         Me.daMutiert_am = New SqlTypes.SqlDateTime(Now)

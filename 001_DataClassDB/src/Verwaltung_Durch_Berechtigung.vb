@@ -94,7 +94,7 @@ Public Class Verwaltung_Durch_Berechtigung
 		clKey.Dispose()
 		Me.cpMainConnectionProvider = conn
 
-		Me.iBerechtigungNr = lng
+		Me.iVerwaltung_Durch_BerechtigungNr = lng
 		Me.daErstellt_am = Now()
 		Me.daMutiert_am = Now()
 		Me.iMutierer = Mitarbeiternr

@@ -94,7 +94,7 @@ Public Class Verwaltung_Durch_Plattform
 		clKey.Dispose()
 		Me.cpMainConnectionProvider = conn
 
-		Me.iPlattformNr = lng
+		Me.iVerwaltung_Durch_PlattformNr = lng
 		Me.daErstellt_am = Now()
 		Me.daMutiert_am = Now()
 		Me.iMutierer = Mitarbeiternr

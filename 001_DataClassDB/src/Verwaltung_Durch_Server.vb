@@ -98,7 +98,7 @@ Public Class Verwaltung_Durch_Server
         clKey.Dispose()
         Me.cpMainConnectionProvider = conn
 
-        Me.iServerNr = lng
+        Me.iVerwaltung_Durch_ServerNr = lng
         Me.daErstellt_am = Now()
         Me.daMutiert_am = Now()
         Me.iMutierer = Mitarbeiternr

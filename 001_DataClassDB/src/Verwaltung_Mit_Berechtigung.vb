@@ -123,7 +123,7 @@ Public Class Verwaltung_Mit_Berechtigung
         cpMainConnectionProvider = conn
 
         With Me
-            .iBerechtigungNr = nr
+            .iVerwaltung_mit_BerechtigungNr = nr
             .daErstellt_am = DateAndTime.Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr

@@ -124,7 +124,7 @@ Public Class Verwaltung_Mit_FunktionStelle
         cpMainConnectionProvider = conn
 
         With Me
-            .iFunktionStelleNr = nr
+            .iVerwaltung_Mit_FunktionStelleNr = nr
             .daErstellt_am = DateAndTime.Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr

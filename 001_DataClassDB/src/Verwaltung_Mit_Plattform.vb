@@ -123,7 +123,7 @@ Public Class Verwaltung_Mit_Plattform
         cpMainConnectionProvider = conn
 
         With Me
-            .iPlattformNr = nr
+            .iVerwaltung_Mit_PlattformNr = nr
             .daErstellt_am = DateAndTime.Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr

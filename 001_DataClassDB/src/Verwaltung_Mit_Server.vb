@@ -99,7 +99,7 @@ Public Class Verwaltung_Mit_Server
 
         Me.cpMainConnectionProvider = conn
 
-        Me.iServerNr = myVal
+        Me.iVerwaltung_Mit_ServerNr = myVal
         Me.daErstellt_am = Now
         Me.daMutiert_am = Now
         Me.iMutierer = Mitarbeiternr

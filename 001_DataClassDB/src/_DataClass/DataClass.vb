@@ -49,7 +49,7 @@ Public Class DataClass
     ''' <summary>
     ''' Creates an object through its parameterless constructor. Type.GetType without an assembly
     ''' name searches only the calling assembly and mscorlib, so ClassName must include the
-    ''' namespace, e.g. "_DataClass.db.Personal".
+    ''' namespace, e.g. "_DataClass.DB.Personal".
     ''' </summary>
     Public Shared Function CreateNew(ByVal ClassName As String) As Object
         If ClassName Is Nothing Then
@@ -296,7 +296,7 @@ Public Class DataClass
         Dim objobj
         ' Placeholder only; CreateNew replaces it through ByRef.
         objobj = New Object
-        CreateNew("_DataClass.db." & Type, objobj)
+        CreateNew("_DataClass.DB." & Type, objobj)
 
         ' Late-bound: get_data, Get_Keyvalue, sbezeichnung, sbeschreibung, sFunktionsstelle,
         ' stgnummer and sname are resolved at run time on the class that Type names. A class

@@ -66,7 +66,7 @@ Namespace Utils
                 my_dbkey.cpMainConnectionProvider = conn
 
                 ' The new row's number comes from the key table for "SecurityObject".
-                Dim mykeycurr As Integer = my_dbkey.dbkey("SecurityObject")
+                Dim mykeycurr As Integer = my_dbkey.get_dbkey("SecurityObject")
                 cSecurity_object.cpMainConnectionProvider = conn
                 conn.OpenConnection()
                 cSecurity_object.iSecurityObjectNr = mykeycurr
