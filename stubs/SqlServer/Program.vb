@@ -145,7 +145,7 @@ Class Session
     End Sub
 
     ''' <summary>The TDS type that a value of this .NET type is sent as.</summary>
-    Private Sub TypeInfo(t As Type)
+    Private Sub TypeInfo(t As Type, Optional scale As Integer = 10)
         If t Is GetType(Integer) OrElse t Is GetType(Short) OrElse t Is GetType(Byte) Then
             W8(&H26) : W8(4)
         ElseIf t Is GetType(Long) Then
@@ -155,7 +155,7 @@ Class Session
         ElseIf t Is GetType(Double) OrElse t Is GetType(Single) Then
             W8(&H6D) : W8(8)
         ElseIf t Is GetType(Decimal) Then
-            W8(&H6A) : W8(17) : W8(38) : W8(10)
+            W8(&H6A) : W8(17) : W8(38) : W8(scale)
         ElseIf t Is GetType(DateTime) Then
             W8(&H6F) : W8(8)
         ElseIf t Is GetType(Byte()) Then
@@ -165,7 +165,7 @@ Class Session
         End If
     End Sub
 
-    Private Sub Value(t As Type, v As Object)
+    Private Sub Value(t As Type, v As Object, Optional scale As Integer = 10)
         If t Is GetType(Integer) OrElse t Is GetType(Short) OrElse t Is GetType(Byte) Then
             If v Is Nothing Then W8(0) Else W8(4) : W32(CInt(v))
         ElseIf t Is GetType(Long) Then
@@ -176,8 +176,8 @@ Class Session
             If v Is Nothing Then W8(0) Else W8(8) : W64(BitConverter.DoubleToInt64Bits(CDbl(v)))
         ElseIf t Is GetType(Decimal) Then
             If v Is Nothing Then W8(0) : Return
-            Dim d = Math.Round(CDec(v), 10)
-            Dim mag = BigInteger.Abs(New BigInteger(d * 10000000000D))
+            Dim d = Math.Round(CDec(v), scale)
+            Dim mag = BigInteger.Abs(New BigInteger(d * CDec(Math.Pow(10, scale))))
             Dim b(15) As Byte
             Array.Copy(mag.ToByteArray(), b, Math.Min(16, mag.ToByteArray().Length))
             W8(17) : W8(If(d < 0, 0, 1)) : WBytes(b)
@@ -203,15 +203,16 @@ Class Session
     ''' <summary>COLMETADATA, the rows and a DONE (or DONEINPROC) token with DONE_MORE.</summary>
     Private Sub ResultSet(r As NpgsqlDataReader, doneToken As Integer)
         Dim types = Enumerable.Range(0, r.FieldCount).Select(Function(i) FieldType(r, i)).ToArray()
+        Dim scales = r.GetColumnSchema().Select(Function(c) If(c.NumericScale, 10)).ToArray()
         W8(&H81) : W16(types.Length)
         For i = 0 To types.Length - 1
-            W32(0) : W16(1) : TypeInfo(types(i)) : BVarchar(r.GetName(i))
+            W32(0) : W16(1) : TypeInfo(types(i), scales(i)) : BVarchar(r.GetName(i))
         Next
         Dim rows = 0L
         While r.Read()
             W8(&HD1)
             For i = 0 To types.Length - 1
-                Value(types(i), If(r.IsDBNull(i), Nothing, r.GetValue(i)))
+                Value(types(i), If(r.IsDBNull(i), Nothing, r.GetValue(i)), scales(i))
             Next
             rows += 1
         End While
@@ -377,6 +378,7 @@ Class Session
     ''' <summary>The T-SQL spellings that the program's own SQL uses and PostgreSQL does not.</summary>
     Private Shared Function Rewrite(sql As String) As String
         sql = Regex.Replace(sql, "\bdbo\.", "", RegexOptions.IgnoreCase)
+        sql = Regex.Replace(sql, "convert\(\s*datetime\s*,\s*('[^']*')\s*,\s*104\s*\)", "to_timestamp($1, 'DD.MM.YYYY HH24:MI:SS')::timestamp", RegexOptions.IgnoreCase)
         Return Regex.Replace(sql, "\[([^\]]*)\]", "$1")
     End Function
 
