@@ -1,6 +1,8 @@
 -- The configuration rows the program needs to start and work; no demo data.
 insert into applikation values (1, true, '/tmp/quavovik', 'EXT');
 insert into mitarbeiter values (1, 'Administrator', 'QUAVOVIK', 'admin');
+-- Message 2: no Mitarbeiter has the Windows user name (frmMain without login dialog)
+insert into meldungstexte values (2, 'de', 'Für Ihren Windows-Benutzer ist kein Mitarbeiter erfasst.');
 
 -- Objekt rows in Struktur_Selectiontype order; DBOBject is the 001 class CreateNew makes.
 insert into objekt (objektnr, bezeichnung, beschreibung, erstellt_am, mutiert_am, mutierer, dbobject) values
