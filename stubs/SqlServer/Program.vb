@@ -53,17 +53,23 @@ Class Session
                 req = ReadMessage(type)
                 If req Is Nothing Then Exit Do
                 pos = 0
-                Select Case type
-                    Case &H12 : PreLogin()
-                    Case &H10 : Login()
-                    Case &H1 : SkipHeaders() : Batch(Encoding.Unicode.GetString(req, pos, req.Length - pos), Nothing, &HFD)
-                    Case &H3 : SkipHeaders() : Rpc()
-                    Case &HE : SkipHeaders() : Transaction()
-                    Case &H6 : Done(&HFD, &H20, 0, 0)
-                End Select
+                Try
+                    Select Case type
+                        Case &H12 : PreLogin()
+                        Case &H10 : Login()
+                        Case &H1 : SkipHeaders() : Batch(Encoding.Unicode.GetString(req, pos, req.Length - pos), Nothing, &HFD)
+                        Case &H3 : SkipHeaders() : Rpc()
+                        Case &HE : SkipHeaders() : Transaction()
+                        Case &H6 : Done(&HFD, &H20, 0, 0)
+                    End Select
+                Catch ex As Exception When Not TypeOf ex Is IOException
+                    outp = New MemoryStream
+                    ErrorToken(ex.Message) : Done(&HFD, DONE_ERROR, 0, 0)
+                End Try
                 Send()
             Loop
-        Catch ex As IOException
+        Catch ex As Exception
+            Console.WriteLine(ex.Message)
         Finally
             If tx IsNot Nothing Then tx.Dispose()
             pg.Dispose()
