@@ -45,6 +45,9 @@ create table objektbeziehung (objekt_beziehungnr int primary key, objekt1 int re
 create table mitarbeiter (mitarbeiternr int primary key, name varchar(255), vorname varchar(255), tgnummer varchar(255));
 create table applikation (applikationsnr int primary key, showlogin boolean not null, tmp_filepath varchar(255) not null, tag_externe_ma varchar(255));
 create table meldungstexte (meldungstextnr int primary key, sprache varchar(10), text varchar(1024));
+-- Security objects: the controls registered per form (Objekt-Lister); a row in
+-- securityrestriction takes one of them from one Mitarbeiter.
+create table securityobject (securityobjectnr int primary key, securityform varchar(255), securityobjecttype varchar(255), securityobject varchar(255), securityobjectitem varchar(255), securityobjectdescriotion varchar(255), level int, aktiv boolean not null default true, erstellt_am timestamp, mutiert_am timestamp, mutierer int, mandantnr int);
 create table mailtexte (id int primary key, beschreibung varchar(255), inhalt varchar(2048), erstellt_am timestamp, mutiert_am timestamp, mutierer int, aktiv boolean);
 
 -- pr_<table>_insert, _update, _delete, _selectone and _selectall for every table, as the record
@@ -91,4 +94,12 @@ create function my_mitarbeiter_selectwithtgnummer(stgnummer varchar, out ierrorc
 begin
   open rs for select * from mitarbeiter where lower(tgnummer) = lower(stgnummer);
   ierrorcode := 0;
+end $$;
+
+-- The security objects of a form, each with gesperrt for the Mitarbeiter (forms compared without case)
+create table securityrestriction (mitarbeiternr int references mitarbeiter, securityobjectnr int references securityobject, primary key (mitarbeiternr, securityobjectnr));
+create function my_security_get_objects(form varchar, imitarbeiternr int, out rs refcursor) language plpgsql as $$
+begin
+  open rs for select o.*, exists (select from securityrestriction r where r.securityobjectnr = o.securityobjectnr and r.mitarbeiternr = imitarbeiternr) as gesperrt
+    from securityobject o where lower(o.securityform) = lower(form) and o.aktiv;
 end $$;

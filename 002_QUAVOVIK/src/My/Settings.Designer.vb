@@ -29,6 +29,71 @@ Namespace My
                 Return CType(Me("ConnectionString"), String)
             End Get
         End Property
+        ''' <summary>
+        ''' Days before its Termin from which a temporary permission counts as due soon.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("7")>
+        Public ReadOnly Property Tage() As Integer
+            Get
+                Return CType(Me("Tage"), Integer)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Text colour of a valid temporary permission (HTML colour).
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("#006400")>
+        Public ReadOnly Property Foreground_gueltig() As String
+            Get
+                Return CType(Me("Foreground_gueltig"), String)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Text colour of a temporary permission due within Tage days.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("#000000")>
+        Public ReadOnly Property Foreground_vor_ablauf() As String
+            Get
+                Return CType(Me("Foreground_vor_ablauf"), String)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Background of a temporary permission due within Tage days.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("#FFFF99")>
+        Public ReadOnly Property Background_vor_ablauf() As String
+            Get
+                Return CType(Me("Background_vor_ablauf"), String)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Text colour of an expired temporary permission.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("#FFFFFF")>
+        Public ReadOnly Property Foreground_abgelaufen() As String
+            Get
+                Return CType(Me("Foreground_abgelaufen"), String)
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Background of an expired temporary permission.
+        ''' </summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("#CC3333")>
+        Public ReadOnly Property Background_abgelaufen() As String
+            Get
+                Return CType(Me("Background_abgelaufen"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
