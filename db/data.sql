@@ -4,15 +4,16 @@ insert into mitarbeiter values (1, 'Administrator', 'QUAVOVIK', 'admin');
 -- Message 2: no Mitarbeiter has the Windows user name (frmMain without login dialog)
 insert into meldungstexte values (2, 'de', 'Für Ihren Windows-Benutzer ist kein Mitarbeiter erfasst.');
 
--- Objekt rows in Struktur_Selectiontype order; DBOBject is the 001 class CreateNew makes.
-insert into objekt (objektnr, bezeichnung, beschreibung, erstellt_am, mutiert_am, mutierer, dbobject) values
-  (0, 'Berechtigung', 'Selektion Berechtigung', now(), now(), 1, '_DataClass.DB.Berechtigung'),
-  (1, 'Organisation', 'Selektion Organisation', now(), now(), 1, '_DataClass.DB.Funktionstelle'),
-  (2, 'Personal', 'Selektion Personal', now(), now(), 1, '_DataClass.DB.Personal'),
-  (3, 'Plattform', 'Selektion Plattform', now(), now(), 1, '_DataClass.DB.Plattform'),
-  (4, 'Server', 'Selektion Server', now(), now(), 1, '_DataClass.DB.Server'),
-  (5, 'Verwaltung durch', 'Selektion Verwaltung durch', now(), now(), 1, '_DataClass.DB.VerwaltungDurch'),
-  (6, 'Verwaltung mit', 'Selektion Verwaltung mit', now(), now(), 1, '_DataClass.DB.VerwaltungMit');
+-- Objekt rows in Struktur_Selectiontype order; DBOBject is the 001 class CreateNew makes. The
+-- detail pane finds a row by its type text (Get_SelectionTypeText) in Bezeichnung or Beschreibung.
+insert into objekt (objektnr, bezeichnung, beschreibung, erstellt_am, mutiert_am, mutierer, dbobject, stored_proc_beziehungen) values
+  (0, 'Berechtigung', 'Selektion Berechtigung', now(), now(), 1, '_DataClass.DB.Berechtigung', 'sp_get_beziehungen'),
+  (1, 'Organisation', 'Funktionstelle', now(), now(), 1, '_DataClass.DB.Funktionstelle', 'sp_get_beziehungen'),
+  (2, 'Personal', 'Selektion Personal', now(), now(), 1, '_DataClass.DB.Personal', 'sp_get_beziehungen'),
+  (3, 'Plattform', 'Selektion Plattform', now(), now(), 1, '_DataClass.DB.Plattform', 'sp_get_beziehungen'),
+  (4, 'Server', 'Selektion Server', now(), now(), 1, '_DataClass.DB.Server', 'sp_get_beziehungen'),
+  (5, 'Verwaltung durch', 'VerwaltungDurch', now(), now(), 1, '_DataClass.DB.VerwaltungDurch', 'sp_get_beziehungen'),
+  (6, 'Verwaltung mit', 'VerwaltungMit', now(), now(), 1, '_DataClass.DB.VerwaltungMit', 'sp_get_beziehungen');
 
 -- A node of type Objekt1 dropped on a record of type Objekt2 makes an Objektname relation;
 -- Key_Umdrehen where the relation class names the two types the other way round.

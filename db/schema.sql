@@ -103,3 +103,124 @@ begin
   open rs for select o.*, exists (select from securityrestriction r where r.securityobjectnr = o.securityobjectnr and r.mitarbeiternr = imitarbeiternr) as gesperrt
     from securityobject o where lower(o.securityform) = lower(form) and o.aktiv;
 end $$;
+
+-- All records with their type text (Get_SelectionTypeText) and the text the tree shows
+create view objekte as
+  select berechtigungnr as id, 'Berechtigung' as typ, bezeichnung, beschreibung, aktiv, parentid from berechtigung
+  union all select funktionstellenr, 'Funktionstelle', bezeichnung, beschreibung, aktiv, parentid from funktionstelle
+  union all select personalnr, 'Personal', concat_ws(' ', tgnummer, name), beschreibung, aktiv, parentid from personal
+  union all select plattformnr, 'Plattform', bezeichnung, beschreibung, aktiv, parentid from plattform
+  union all select servernr, 'Server', bezeichnung, beschreibung, aktiv, parentid from server
+  union all select verwaltung_durchnr, 'VerwaltungDurch', bezeichnung, beschreibung, aktiv, parentid from verwaltung_durch
+  union all select verwaltung_mitnr, 'VerwaltungMit', bezeichnung, beschreibung, aktiv, parentid from verwaltung_mit;
+
+-- The tree of one Objekt type (@Root its Bezeichnung): a row 0 that the relation id -> Parentid
+-- needs, the root node -(Objektnr + 1) with Parentid 0, then the active records under their
+-- parent, or under the root where the parent is missing; ImageIndex per type, + 1 with children.
+create function sp_get_struktur(root varchar, out rs refcursor) language plpgsql as $$
+declare nr int; bild int;
+begin
+  select objektnr into nr from objekt where bezeichnung = root;
+  bild := (array[4, 0, 2, 6, 8, 10, 12])[nr + 1];
+  open rs for
+    with d as (select o.id, o.parentid, o.bezeichnung, concat_ws(' ', o.beschreibung, p.tgnummer, p.name, f.funktionsstelle) as suche
+               from objekte o left join personal p on p.personalnr = o.id left join funktionstelle f on f.funktionstellenr = o.id
+               where o.aktiv and o.typ = (array['Berechtigung', 'Funktionstelle', 'Personal', 'Plattform', 'Server', 'VerwaltungDurch', 'VerwaltungMit'])[nr + 1]),
+         b as (select d.id, case when d.parentid in (select id from d) then d.parentid else -(nr + 1) end as parentid, d.bezeichnung, d.suche from d)
+    select 0 as "id", null::int as "Parentid", '' as "Bezeichnung", 0 as "ImageIndex", '' as "ErweiterteSuche"
+    union all select -(nr + 1), 0, root, bild + 1, ''
+    union all select b.id, b.parentid, b.bezeichnung, bild + case when exists (select from b c where c.parentid = b.id) then 1 else 0 end, b.suche from b;
+end $$;
+
+-- Window size per Mitarbeiter and window number: fnkt 1 reads, fnkt 2 saves
+create table windowsize (windowsnr varchar(255), mitarbeiternr int, width int, height int, primary key (windowsnr, mitarbeiternr));
+create function sp_getset_windowsize(windowsnr varchar, mitarbeiternr int, fnkt int, width int, height int, out rs refcursor) language plpgsql as $$
+begin
+  if fnkt = 2 then
+    insert into windowsize as w values ($1, $2, $4, $5) on conflict on constraint windowsize_pkey do update set width = excluded.width, height = excluded.height;
+  end if;
+  open rs for select w.width as "Width", w.height as "Height" from windowsize w where w.windowsnr = $1 and w.mitarbeiternr = $2;
+end $$;
+
+-- All relations (tables with beziehungstypnr): key1 and key2 are the keys of the two records
+do $$ declare v text; begin
+  select string_agg(format('select %L::text as tabelle, %I as nr, %I as key1, %I as key2, sequenz, beschreibung, aktiv, beziehungstypnr from %I', t, c[1], c[2], c[3], t), ' union all ')
+    into v from (select table_name::text as t, array_agg(column_name::text order by ordinal_position) as c from information_schema.columns
+                 where table_schema = 'public' and table_name in (select table_name from information_schema.columns where table_schema = 'public' and column_name = 'beziehungstypnr')
+                 group by table_name) x;
+  execute 'create view beziehung as ' || v;
+end $$;
+
+-- The relations of one record (keys are unique, so the key alone finds them), for every Objekt
+-- row: the other record, the relation's key and class (Objektname), the record's side (Seite)
+create function sp_get_beziehungen(keyvalue int, typ int, out rs refcursor) language plpgsql as $$
+begin
+  open rs for
+    select o.id as "ID", o.bezeichnung as "Bezeichnung", o.beschreibung as "Beschreibung", b.sequenz as "Sequenz", o.typ as "Typ",
+           case b.beziehungstypnr when 1 then 'Dateneigentümer' end as "Zusatz", b.nr as "Beziehungnr",
+           (select ob.objektname from objektbeziehung ob where lower(ob.objektname) = b.tabelle limit 1) as "Objektname", s.seite as "Seite"
+    from beziehung b
+    cross join lateral (select 1 as seite, b.key2 as anderer where b.key1 = keyvalue union all select 2, b.key1 where b.key2 = keyvalue) s
+    join objekte o on o.id = s.anderer and o.aktiv
+    where b.aktiv order by o.typ, o.bezeichnung;
+end $$;
+
+-- Verwaltung mit / Verwaltung durch / Dateneigentümer (a Personal relation with beziehungstypnr 1)
+-- of a record: fnkt 1 gives the related key, fnkt 2 replaces the relation to objektnr3 by one to
+-- objektnr2 (none where it is not above 0)
+create function getset_beziehung(tabelle text, spalte text, objekt varchar, objektnr int, objektnr2 int, objektnr3 int, fnkt int, mitarbeiternr int, typnr int) returns refcursor language plpgsql as $$
+declare rs refcursor; o text := lower(objekt) || 'nr';
+begin
+  if fnkt = 2 then
+    execute format('update %I set aktiv = false, mutiert_am = now(), mutierer = $1 where %I = $2 and %I = $3 and beziehungstypnr is not distinct from $4', tabelle, o, spalte)
+      using mitarbeiternr, objektnr, objektnr3, typnr;
+    execute format('insert into %I (%I, %I, %I, sequenz, aktiv, erstellt_am, mutiert_am, mutierer, beziehungstypnr) select nextval(''dbkey_seq''), $2, $3, 1, true, now(), now(), $1, $4
+                    where $3 > 0 and not exists (select from %I where %I = $2 and %I = $3 and aktiv and beziehungstypnr is not distinct from $4)', tabelle, tabelle || 'nr', o, spalte, tabelle, o, spalte)
+      using mitarbeiternr, objektnr, objektnr2, typnr;
+  end if;
+  open rs for execute format('select %I from %I where %I = $1 and aktiv and beziehungstypnr is not distinct from $2 order by 1 limit 1', spalte, tabelle, o) using objektnr, typnr;
+  return rs;
+end $$;
+create function sp_getset_verwaltung_mit(objekt varchar, objektnr int, objektnr2 int, objektnr3 int, fnkt int, mitarbeiternr int, out rs refcursor) language sql as $$
+  select getset_beziehung('verwaltung_mit_' || lower(objekt), 'verwaltung_mitnr', objekt, objektnr, objektnr2, objektnr3, fnkt, mitarbeiternr, null) $$;
+create function sp_getset_verwaltung_durch(objekt varchar, objektnr int, objektnr2 int, objektnr3 int, fnkt int, mitarbeiternr int, out rs refcursor) language sql as $$
+  select getset_beziehung('verwaltung_durch_' || lower(objekt), 'verwaltung_durchnr', objekt, objektnr, objektnr2, objektnr3, fnkt, mitarbeiternr, null) $$;
+create function sp_getset_dateneigentuemer(objekt varchar, objektnr int, objektnr2 int, objektnr3 int, fnkt int, mitarbeiternr int, out rs refcursor) language sql as $$
+  select getset_beziehung('personal_' || lower(objekt), 'personalnr', objekt, objektnr, objektnr2, objektnr3, fnkt, mitarbeiternr, 1) $$;
+
+-- The parent record of a record of type objekt
+create function sp_get_parentvalues(objekt varchar, parentid int, out rs refcursor) language plpgsql as $$
+begin
+  open rs for execute format('select * from %I where %I = $1', lower(objekt), lower(objekt) || 'nr') using parentid;
+end $$;
+
+-- Temporary permission of a record (keyvalue): one active row per record, until it is inactivated
+create table tempberechtigung (nrtempberechtigung int primary key default nextval('dbkey_seq'), keyvalue int not null, beschreibung varchar(1024), unterlagen varchar(1024),
+  bearbeiter varchar(1024), kontakt varchar(1024), termin timestamp, aktiv boolean not null default true, mutierer int, mutiert_am timestamp);
+create function sp_set_temporaerberechtigung(beschreibung varchar, unterlagen varchar, bearbeiter varchar, kontkat varchar, termin timestamp, keyvalue int, mitarbeiternr int, out ierrorcode int) language plpgsql as $$
+begin
+  update tempberechtigung t set beschreibung = $1, unterlagen = $2, bearbeiter = $3, kontakt = $4, termin = $5, mutierer = $7, mutiert_am = now() where t.keyvalue = $6 and t.aktiv;
+  if not found then
+    insert into tempberechtigung (keyvalue, beschreibung, unterlagen, bearbeiter, kontakt, termin, mutierer, mutiert_am) values ($6, $1, $2, $3, $4, $5, $7, now());
+  end if;
+  ierrorcode := 0;
+end $$;
+create function sp_get_temporaerberechtigung(keyvalue int, out rs refcursor) language plpgsql as $$
+begin
+  open rs for select t.beschreibung as "Beschreibung", t.unterlagen as "Unterlagen", t.bearbeiter as "Bearbeiter", t.kontakt as "Kontakt", t.termin as "Termin"
+    from tempberechtigung t where t.keyvalue = $1 and t.aktiv;
+end $$;
+-- The active temporary permissions: a Personal record gives Personalnr, any other its key as
+-- Funktionstellenr, with its type as Datatype
+create function sp_get_tempberechtigung(out rs refcursor) language plpgsql as $$
+begin
+  open rs for select t.nrtempberechtigung as "NrTempBerechtigung", case when o.typ = 'Personal' then o.id end as "Personalnr",
+      case when o.typ <> 'Personal' then o.id end as "Funktionstellenr", o.typ as "Datatype", o.bezeichnung as "Bezeichnung", t.termin as "Termin",
+      t.beschreibung as "Beschreibung", t.unterlagen as "Unterlagen", t.bearbeiter as "Bearbeiter", t.kontakt as "Kontakt"
+    from tempberechtigung t join objekte o on o.id = t.keyvalue where t.aktiv order by t.termin;
+end $$;
+create function sp_delete_tempberechtigung(keyvalue int, mitarbeiternr int, out ierrorcode int) language plpgsql as $$
+begin
+  update tempberechtigung set aktiv = false, mutierer = $2, mutiert_am = now() where nrtempberechtigung = $1;
+  ierrorcode := 0;
+end $$;

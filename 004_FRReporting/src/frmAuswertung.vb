@@ -9,6 +9,14 @@ Public Class frmAuswertung
         Me.Auswertungsname = Auswertungname
     End Sub
 
+    ''' <summary>
+    ''' As above, with the folder where the Excel button writes its file.
+    ''' </summary>
+    Public Sub New(ByVal Auswertungname As String, ByRef Auswerungsdaten As DataSet, ByVal TempFilePath As String)
+        Me.New(Auswertungname, Auswerungsdaten)
+        Globals.TmpFilepath = TempFilePath
+    End Sub
+
 
     Private Sub frmAuswertung_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
