@@ -36,3 +36,9 @@ select nextval('dbkey_seq'), o1, o2, now(), now(), 1, n, u from (values
   (6, 1, 'Verwaltung_Mit_FunktionStelle', false), (1, 6, 'Verwaltung_Mit_FunktionStelle', true),
   (6, 3, 'Verwaltung_Mit_Plattform', false), (3, 6, 'Verwaltung_Mit_Plattform', true),
   (6, 4, 'Verwaltung_Mit_Server', false), (4, 6, 'Verwaltung_Mit_Server', true)) r(o1, o2, n, u);
+
+-- Column titles of the temporary-permissions grid
+insert into tabellenspalte values ('TempBerechtigung', 'NrTempBerechtigung', 'Nr.'), ('TempBerechtigung', 'Personalnr', 'Personal-Nr.'),
+  ('TempBerechtigung', 'Funktionstellenr', 'Objekt-Nr.'), ('TempBerechtigung', 'Datatype', 'Typ'), ('TempBerechtigung', 'Termin', 'Termin'),
+  ('TempBerechtigung', 'Beschreibung', 'Beschreibung'), ('TempBerechtigung', 'Unterlagen', 'Unterlagen'), ('TempBerechtigung', 'Bearbeiter', 'Bearbeiter'),
+  ('TempBerechtigung', 'Kontakt', 'Kontakt'), ('TempBerechtigung', 'Bezeichnung', 'Bezeichnung');

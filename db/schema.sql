@@ -224,3 +224,16 @@ begin
   update tempberechtigung set aktiv = false, mutierer = $2, mutiert_am = now() where nrtempberechtigung = $1;
   ierrorcode := 0;
 end $$;
+
+-- objexists > 0 where the form already has this security object
+create function my_security_check_entry(form varchar, objecttype varchar, object varchar, objectitem varchar, out objexists int) language sql as $$
+  select count(*)::int from securityobject s where lower(s.securityform) = lower(form) and s.securityobjecttype = objecttype
+    and s.securityobject = object and coalesce(s.securityobjectitem, '') = coalesce(objectitem, '')
+$$;
+
+-- Column titles of the grids per table
+create table tabellenspalte (tabellenname varchar(255), spaltenname varchar(255), spaltentitel varchar(255), primary key (tabellenname, spaltenname));
+create function sp_get_tabellenspalten(tabellenname varchar, out rs refcursor) language plpgsql as $$
+begin
+  open rs for select t.spaltenname as "Spaltenname", t.spaltentitel as "Spaltentitel" from tabellenspalte t where lower(t.tabellenname) = lower($1);
+end $$;

@@ -21,7 +21,7 @@ Public Class frmcrreporting
     ''' <summary>
     ''' Used for a standard evaluation. Titles and parameters are read from the passed auswertung.
     ''' </summary>
-    Public Sub New(ByRef ds As DataSet, ByVal Auswertungnr As Integer, ByRef auswertung As _FRReporting.QUAVAREL.Auswertung.clsAuswertung, ByVal printparam As Boolean, ByVal Design As Boolean)
+    Public Sub New(ByRef ds As DataSet, ByVal Auswertungnr As Integer, ByRef auswertung As Global._FRReporting.QUAVAREL.Auswertung.clsAuswertung, ByVal printparam As Boolean, ByVal Design As Boolean)
         InitializeComponent()
         Me.ds = ds
         Me.auswertungnr = Auswertungnr

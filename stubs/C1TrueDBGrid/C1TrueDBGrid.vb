@@ -4,7 +4,8 @@
 ' current row (Bookmark) feeds Columns(...).Value, a click on a column header selects that column
 ' (SelectedCols), FetchRowStyle colours the rows after each binding, FetchScrollTips shows a tip
 ' while scrolling, ExportToDelimitedFile writes the visible rows, PrintInfo.PrintPreview shows
-' the grid in the print preview. FilterBar is kept, not drawn.
+' the grid in the print preview, SaveLayout/LoadLayout keep the column widths and order in a file.
+' FilterBar is kept, not drawn.
 Imports System.ComponentModel
 Imports System.Drawing.Printing
 
@@ -402,6 +403,20 @@ Namespace C1.Win.C1TrueDBGrid
             RaiseEvent FetchScrollTips(Me, args)
             m_tip.ForeColor = args.TipStyle.ForeColor
             m_tip.Show(args.ScrollTip, Me, PointToClient(Cursor.Position), 1000)
+        End Sub
+
+        ' The layout file holds one line per column: name, width, display position.
+        Public Sub SaveLayout(filename As String)
+            IO.File.WriteAllLines(filename, MyBase.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Name & ";" & c.Width & ";" & c.DisplayIndex))
+        End Sub
+
+        Public Sub LoadLayout(filename As String)
+            For Each line In IO.File.ReadAllLines(filename)
+                Dim f = line.Split(";"c)
+                If Not MyBase.Columns.Contains(f(0)) Then Continue For
+                MyBase.Columns(f(0)).Width = CInt(f(1))
+                MyBase.Columns(f(0)).DisplayIndex = CInt(f(2))
+            Next
         End Sub
 
         ' Writes the visible columns of the visible rows, each value between prefix and suffix.

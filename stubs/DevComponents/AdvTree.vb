@@ -213,6 +213,7 @@ Namespace DevComponents.AdvTree
 
     Public Class AdvTree
         Inherits TreeView
+        Implements ISupportInitialize
 
         Public Const NodeFormat As String = "DevComponents.AdvTree.Node"
 
@@ -241,6 +242,12 @@ Namespace DevComponents.AdvTree
 
         Public Sub New()
             HideSelection = False
+        End Sub
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
 
         Public Shadows ReadOnly Property Nodes As NodeCollection

@@ -60,6 +60,50 @@ Namespace Utils
             Next
         End Sub
 
+        ''' <summary>
+        ''' Registers each named control of the form, and each item of its tool and menu strips, as
+        ''' a security object once, under this Mitarbeiter.
+        ''' </summary>
+        Public Sub List_Form_Controls(ByVal frm As Form)
+            Globals.conn.sConnectionString = Connection.sConnectionString
+            Globals.Mitarbeiternr = Mitarbeiternr
+            Dim liste As New ControlsCollection(frm)
+            For Each ctl As Control In liste.Controls
+                If ctl.Name = "" Then Continue For
+                Dim obj As New MyFormControls(ctl, frm.Name, LCase(ctl.GetType.Name), ctl.Name, "")
+                obj.Write_Object_to_DB()
+                If TypeOf ctl Is ToolStrip Then List_Items(frm, ctl.Name, CType(ctl, ToolStrip).Items, 1)
+            Next
+        End Sub
+
+        Private Sub List_Items(ByVal frm As Form, ByVal Stripname As String, ByVal items As ToolStripItemCollection, ByVal level As Integer)
+            For Each item As ToolStripItem In items
+                If item.Name = "" Then Continue For
+                Dim obj As New MyFormControls(item, frm.Name, LCase(item.GetType.Name), Stripname, item.Name, level)
+                obj.Write_Object_to_DB()
+                If TypeOf item Is ToolStripDropDownItem Then List_Items(frm, Stripname, CType(item, ToolStripDropDownItem).DropDownItems, level + 1)
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' An image of the form, written as PNG to the temp folder and printed where a printer is
+        ''' installed. Returns the file.
+        ''' </summary>
+        Public Function Print_Screen(ByVal frm As Form) As String
+            Dim bild As New Bitmap(frm.Width, frm.Height)
+            frm.DrawToBitmap(bild, New Rectangle(0, 0, bild.Width, bild.Height))
+            Dim datei As String = IO.Path.Combine(IO.Path.GetTempPath(), frm.Name & ".png")
+            bild.Save(datei, Imaging.ImageFormat.Png)
+            If Printing.PrinterSettings.InstalledPrinters.Count > 0 Then
+                Using doc As New Printing.PrintDocument
+                    AddHandler doc.PrintPage, Sub(sender, e) e.Graphics.DrawImage(bild, e.MarginBounds.Location)
+                    doc.Print()
+                End Using
+            End If
+            bild.Dispose()
+            Return datei
+        End Function
+
         Public Function Check_DataObjectReadonly(ByVal Objekttyp As String) As Boolean
             Return Get_SecurityObjects("DataObject").Select("gesperrt = true").Any(Function(r) r("SecurityObject").ToString = Objekttyp)
         End Function

@@ -61,8 +61,8 @@ Namespace Utils
 
             Else
 
-                Dim cSecurity_object As New _FRReporting.DB.clsSecurityObject
-                Dim my_dbkey As New _FRReporting.DB.clsMyKey_Tabelle
+                Dim cSecurity_object As New Global._FRReporting.DB.clsSecurityObject
+                Dim my_dbkey As New Global._FRReporting.DB.clsMyKey_Tabelle
                 my_dbkey.cpMainConnectionProvider = conn
 
                 ' The new row's number comes from the key table for "SecurityObject".

@@ -10,7 +10,7 @@ Partial Public Class clsAuswertung
     Private Auswertungen As New DataSet
     Private Mitarbeiter_Auswerungsparameter As New DB.clsMitarbeiter_Auswertungsparameter
     Public AuswertungParameter As New DataTable
-    Public Auswertung As New _FRReporting.DB.clsAuswertung
+    Public Auswertung As New Global._FRReporting.DB.clsAuswertung
     Public MitarbeiterAuswertungsparameter As New DataTable
     Private sheader1 As String
     Private sheader2 As String
