@@ -42,3 +42,6 @@ insert into tabellenspalte values ('TempBerechtigung', 'NrTempBerechtigung', 'Nr
   ('TempBerechtigung', 'Funktionstellenr', 'Objekt-Nr.'), ('TempBerechtigung', 'Datatype', 'Typ'), ('TempBerechtigung', 'Termin', 'Termin'),
   ('TempBerechtigung', 'Beschreibung', 'Beschreibung'), ('TempBerechtigung', 'Unterlagen', 'Unterlagen'), ('TempBerechtigung', 'Bearbeiter', 'Bearbeiter'),
   ('TempBerechtigung', 'Kontakt', 'Kontakt'), ('TempBerechtigung', 'Bezeichnung', 'Bezeichnung');
+
+-- The root folder of the report catalogue
+insert into auswertungordner values (0, null, 'Auswertungen', '');

@@ -48,6 +48,12 @@ create table meldungstexte (meldungstextnr int primary key, sprache varchar(10),
 -- Security objects: the controls registered per form (Objekt-Lister); a row in
 -- securityrestriction takes one of them from one Mitarbeiter.
 create table securityobject (securityobjectnr int primary key, securityform varchar(255), securityobjecttype varchar(255), securityobject varchar(255), securityobjectitem varchar(255), securityobjectdescriotion varchar(255), level int, aktiv boolean not null default true, erstellt_am timestamp, mutiert_am timestamp, mutierer int, mandantnr int);
+-- Reports: the catalogue of folders (ordnernr 0 is the root folder, top-level folders have parent
+-- 0), the report definitions (sqltype SQL or VIEW: the text, a WHERE is appended; SP: a function
+-- that takes sqlwhere), the per-employee parameter sets and the FastReport template per report
+create table auswertungordner (ordnernr int primary key, parentid int, bezeichnung varchar(255), beschreibung varchar(1024));
+create table auswertung (auswertungnr int primary key, ordnernr int not null default 0, bezeichnung varchar(255), beschreibung varchar(1024), sql text not null default '', sqltype varchar(10) not null default 'SQL', report boolean not null default false, excel_report boolean not null default true);
+create table mitarbeiter_auswertungsparameter (mitarbeiter_auswertungsparameternr int primary key, auswertungnr int, mitarbeiternr int, beschreibung varchar(255), parameterdaten text, titelzeile1 varchar(255), titelzeile2 varchar(255), sqlwhere text, paramprint boolean not null default false);
 create table mailtexte (id int primary key, beschreibung varchar(255), inhalt varchar(2048), erstellt_am timestamp, mutiert_am timestamp, mutierer int, aktiv boolean);
 
 -- pr_<table>_insert, _update, _delete, _selectone and _selectall for every table, as the record
@@ -236,4 +242,61 @@ create table tabellenspalte (tabellenname varchar(255), spaltenname varchar(255)
 create function sp_get_tabellenspalten(tabellenname varchar, out rs refcursor) language plpgsql as $$
 begin
   open rs for select t.spaltenname as "Spaltenname", t.spaltentitel as "Spaltentitel" from tabellenspalte t where lower(t.tabellenname) = lower($1);
+end $$;
+
+-- Criteria a report offers: operator list, value list (fixed "a;b" or a SP_ procedure), type and
+-- field (";"-lists as FrmReportSelect reads them)
+create table auswertungparameter (auswertungparameternr int primary key default nextval('dbkey_seq'), auswertungnr int not null, sequenz int not null default 1,
+  bezeichnung varchar(255) not null, operator varchar(255) not null default '=', feldbezug varchar(1024), paramtype varchar(255) not null default 'VARCHAR', dbfeldname varchar(255) not null);
+-- The template file of a report, columns read by position; the bytes of the file as they are
+create table auswertungrptdatei (auswertungdateinr int primary key, quelle varchar(1024), dateiname varchar(255), datei bytea, erstellt_am timestamp, mutiert_am timestamp, mitarbeiternr int);
+-- A report with rows here is shown only to these Mitarbeiter; one without rows to everyone
+create table auswertung_mitarbeiter (auswertungnr int, mitarbeiternr int, primary key (auswertungnr, mitarbeiternr));
+
+create function sp_auswertung_get_auswertungen(mitarbeiternr int, out rs refcursor) language plpgsql as $$
+begin
+  open rs for
+    select o.ordnernr as "id", o.parentid as "Parentid", o.bezeichnung as "Bezeichnung", 0 as "auswertungnr", o.beschreibung as "Beschreibung" from auswertungordner o
+    union all
+    select a.auswertungnr, a.ordnernr, a.bezeichnung, a.auswertungnr, a.beschreibung from auswertung a
+    where not exists (select from auswertung_mitarbeiter m where m.auswertungnr = a.auswertungnr)
+       or exists (select from auswertung_mitarbeiter m where m.auswertungnr = a.auswertungnr and m.mitarbeiternr = $1)
+    order by 3;
+end $$;
+create function sp_rpt_get_auswertungparameter(auswertungnr varchar, out rs refcursor) language plpgsql as $$
+begin
+  open rs for select p.bezeichnung as "Bezeichnung", p.operator as "Operator", p.feldbezug as "Feldbezug", p.paramtype as "Paramtype", p.dbfeldname as "dbfeldname"
+    from auswertungparameter p where p.auswertungnr = $1::int order by p.sequenz;
+end $$;
+create function sp_mitarbeiter_auswertungparamter_selectall(mitarbeiternr int, auswertungnr int, out rs refcursor) language plpgsql as $$
+begin
+  open rs for select p.mitarbeiter_auswertungsparameternr as "Mitarbeiter_AuswertungsparameterNr", p.beschreibung as "Beschreibung", p.parameterdaten as "Parameterdaten",
+      p.titelzeile1 as "Titelzeile1", p.titelzeile2 as "Titelzeile2", p.paramprint as "ParamPrint", p.sqlwhere as "SQLWhere"
+    from mitarbeiter_auswertungsparameter p where p.mitarbeiternr = $1 and p.auswertungnr = $2 order by p.beschreibung;
+end $$;
+
+-- Start (1) or end (0) of the last or the current week, month, quarter or year
+create function get_dateperiode(periode varchar, anfang int) returns timestamp language sql as $$
+  select case when anfang = 1 then s else s + ('1 ' || e)::interval - interval '1 microsecond' end
+  from (select date_trunc(e, now()::timestamp) - case when periode like 'Last%' then ('1 ' || e)::interval else interval '0' end as s, e
+        from (select lower(substr(periode, case when periode like 'Last%' then 5 else 4 end)) as e) x) y
+$$;
+-- T-SQL bit columns are compared with 1 and 0
+create function bool_eq_int(boolean, integer) returns boolean language sql immutable as 'select $1 = ($2 <> 0)';
+create function bool_ne_int(boolean, integer) returns boolean language sql immutable as 'select $1 <> ($2 <> 0)';
+create operator = (leftarg = boolean, rightarg = integer, function = bool_eq_int, negator = <>);
+create operator <> (leftarg = boolean, rightarg = integer, function = bool_ne_int, negator = =);
+-- A WHERE text as FrmReportSelect builds it, for the report functions (sqltype SP) that run it
+create function tsql_where(sqlwhere text) returns text language sql immutable as $$
+  select regexp_replace(regexp_replace(coalesce(sqlwhere, ''), '\mdbo\.', '', 'gi'),
+    'convert\(\s*datetime\s*,\s*(''[^'']*'')\s*,\s*104\s*\)', 'to_timestamp(\1, ''DD.MM.YYYY HH24:MI:SS'')::timestamp', 'gi')
+$$;
+
+-- Value lists for report criteria (Feldbezug SP_<type>): the active records of one type
+do $$ declare t text; begin
+  foreach t in array array['Berechtigung', 'Funktionstelle', 'Personal', 'Plattform', 'Server', 'VerwaltungDurch', 'VerwaltungMit'] loop
+    execute format('create function %I(out rs refcursor) language plpgsql as $f$ begin
+      open rs for select id as "KeyValue", bezeichnung as "Bezeichnung", concat_ws(%L, bezeichnung, beschreibung) as "Searchvalue1" from objekte where typ = %L and aktiv order by 2;
+    end $f$', 'sp_' || lower(t), ' ', t);
+  end loop;
 end $$;

@@ -35,6 +35,10 @@ Public Class frmExportContainer
         ListView1.Columns(2).Width = CInt(ListView1.Width / 3)
     End Sub
 
+    Private Sub frmExportContainer_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Globals.ExcelExport_Form_exists = False
+    End Sub
+
     Private Sub TSBtnQuit_Click(sender As Object, e As EventArgs) Handles TSBtnQuit.Click
         Globals.ExcelExport_Form_exists = False
         Me.Close()

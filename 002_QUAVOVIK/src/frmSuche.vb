@@ -59,7 +59,7 @@ Public Class frmSuche
             Dim Node As New Node
             Node = u.FindNode(SuchTree.Nodes, CInt(drX(0)), "")
             ' Typ stays empty when the ID is not found in the tree.
-            If Not (Node Is Nothing) Then drX(1) = u.TreeView_GetRootNode(SuchTree, Node)
+            If Not (Node Is Nothing) Then drX(1) = New _DataClass.DataClass().Get_SelectionTypeText(u.TreeView_GetRootNode(SuchTree, Node))
         Next
 
 

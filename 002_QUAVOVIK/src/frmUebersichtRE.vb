@@ -86,7 +86,7 @@ Public Class frmUebersichtRE
         Try
             ' This takes over the grid of a move/copy started earlier, as stored by
             ' evh_Select_to_MoveCopy. On error the field stays Nothing.
-            movecopy_grid = MoveCopy_Grid
+            movecopy_grid = Globals.MoveCopy_Grid
         Catch ex As Exception
         End Try
         Refresh_Tree(KeyValue)
@@ -125,7 +125,7 @@ Public Class frmUebersichtRE
         '-------Constructor für Mdidichildform
         '----->  Das FOrmular übernimmt die werte aus der Hauptform
         InitializeComponent()
-        KeyValue = Keyvalue
+        Me.KeyValue = Keyvalue
         Datenklasse.Mitarbeiternr = clsmitarbeiter.iMitarbeiternr.Value
         Datenklasse.ConnectionString = sConnectionString
     End Sub
@@ -619,7 +619,7 @@ Public Class frmUebersichtRE
                 Me.Cursor = Cursors.Default
             End If
             '------------ update treesearch
-            evh.Fire_Update_Treesearch(Me.ParentForm)
+            evh.Fire_Update_Treesearch(Me)
         End If
     End Sub
     Public Sub Delete_Entries()
@@ -876,7 +876,7 @@ Public Class frmUebersichtRE
             newnode_C.Text = obj.sbezeichnung.ToString
             ' Personal nodes show their number and name instead of sbezeichnung. This string must
             ' match what Get_DBObjektname returns for that class.
-            If objektname = "_DataClass.db.Personal" Then
+            If objektname = "_DataClass.DB.Personal" Then
                 newnode_C.Text = obj.stgnummer.ToString & " " & obj.sname.ToString
             End If
 
@@ -960,7 +960,7 @@ Public Class frmUebersichtRE
         End If
         movecopy_sourcekey = sourcekey
         movecopy_grid = grid
-        MoveCopy_Grid = grid
+        Globals.MoveCopy_Grid = grid
     End Sub
     Private Sub evh_Refresh_Selectednodes() Handles evh.Refresh_Selectednodes
         Try

@@ -490,9 +490,9 @@ Public Class FrmReportSelect
                 hstr = Replace(hstr, "'", "''")
                 Select Case h
                     Case "="
-                        retstr = feldname & " >  convert(datetime,'" & hstr & " 00:00:00',104) and " & feldname & " <  convert(datetime,'" & hstr & " 23:59:59',104)"
+                        retstr = feldname & " >=  convert(datetime,'" & hstr & " 00:00:00',104) and " & feldname & " <=  convert(datetime,'" & hstr & " 23:59:59',104)"
                     Case "<>"
-                        retstr = feldname & " <  convert(datetime,'" & hstr & " 00:00:00',104) and " & feldname & " >  convert(datetime,'" & hstr & " 23:59:59',104)"
+                        retstr = "(" & feldname & " <  convert(datetime,'" & hstr & " 00:00:00',104) or " & feldname & " >  convert(datetime,'" & hstr & " 23:59:59',104))"
                     Case ">="
                         retstr = feldname & " " & h & " convert(datetime,'" & hstr & " 00:00:00',104)"
                     Case ">"
@@ -507,7 +507,7 @@ Public Class FrmReportSelect
             Case "DATUM+1"
                 dt = CDate(hstr)
                 dt = DateAdd(DateInterval.Day, 1, dt)
-                hstr = dt.ToString
+                hstr = dt.ToString("dd.MM.yyyy")
                 retstr = feldname & " " & h & " convert(datetime,'" & hstr & " 00:00:00',104)"
             Case "BOOLEAN"
                 If UCase(hstr) = "TRUE" Or UCase(hstr) = "JA" Then
@@ -629,9 +629,9 @@ Public Class FrmReportSelect
             cbValue.Enabled = False
         Next
 
-        'leere andor
+        'leere andor (the one in this row, before its parameter)
         CtrlList.Clear()
-        GetControl(Me, "cbandor" & s, CtrlList)
+        GetControl(Me, "cbandor" & s - 1, CtrlList)
         For Each cbValue As ComboBox In CtrlList
             cbValue.Text = ""
         Next
@@ -775,7 +775,7 @@ Public Class FrmReportSelect
                     Dim aktparam As String() = p(ctrlcount).Split("~")
 
                     Dim andor As String
-                    If ctrlcount > 1 Then
+                    If ctrlcount > 0 Then
                         Dim param As String() = oandorparam.Split(";")
                         Dim and_or As String() = param(ctrlcount - 1).Split("~")
                         andor = and_or(1)
@@ -833,6 +833,8 @@ Public Class FrmReportSelect
                     'andor auswerten (besetzung)
                     LL.Clear()
                     GetControl(Me, "cbandor" & Trim(Str(p_nr)), LL)
+                    ' The last row (7) has no and/or of its own.
+                    If LL.Count > 0 Then
                     cbm = LL(0)
                     found = False
                     For ii = 0 To cbm.Items.Count - 1
@@ -843,6 +845,7 @@ Public Class FrmReportSelect
                     Next
                     If Not found Then
                         cbm.Text = andor
+                    End If
                     End If
 
 

@@ -415,9 +415,9 @@ Public Class MyDocMgmt
 
             Dim bData() As Byte
             bData = MyRow(3)
-            Dim bDataCount As Long = UBound(bData)
+            Dim bDataCount As Long = bData.Length
 
-            Dim fstream As New FileStream(filename, FileMode.OpenOrCreate, FileAccess.Write)
+            Dim fstream As New FileStream(filename, FileMode.Create, FileAccess.Write)
 
             fstream.Write(bData, 0, bDataCount)
             fstream.Close()
@@ -532,9 +532,9 @@ Public Class MyDocMgmt
             Dim bData() As Byte
             ' Column 1 holds the file bytes, matching what Save_Architekturfile writes.
             bData = MyRow(1)
-            Dim bDataCount As Long = UBound(bData)
+            Dim bDataCount As Long = bData.Length
 
-            Dim fstream As New FileStream(filename, FileMode.OpenOrCreate, FileAccess.Write)
+            Dim fstream As New FileStream(filename, FileMode.Create, FileAccess.Write)
 
             fstream.Write(bData, 0, bDataCount)
             fstream.Close()

@@ -126,7 +126,6 @@ Partial Public Class clsAuswertung
         '' in Abhängigkeit des sql types:
         ''   bei SQL: sql-string + sqlwhere anhängen
         ''   bei VIEW + SP: sql-string + sqlwhere in Variable mit Namen @sqlwhere angeben
-        scod.CommandText = sql
         Select Case UCase(sqltype)
             Case "SQL"
                 If sqlwhere <> "" Then sql = sql & " where " & sqlwhere
@@ -136,6 +135,7 @@ Partial Public Class clsAuswertung
                 scod.CommandType = CommandType.StoredProcedure
                 scod.Parameters.Add(New SqlClient.SqlParameter("@sqlwhere", SqlDbType.VarChar, 1024, ParameterDirection.Input, True, 0, 0, "", DataRowVersion.Proposed, sqlwhere))
         End Select
+        scod.CommandText = sql
 
         scod.Connection = Globals.conn.scoDBConnection
 
