@@ -300,3 +300,75 @@ do $$ declare t text; begin
     end $f$', 'sp_' || lower(t), ' ', t);
   end loop;
 end $$;
+
+-- Lookups of the Excel import: the key as text in resultat (empty where none)
+create function sp_get_personal_by_tgnummer(tgnummer varchar, out resultat varchar) language sql as $$
+  select coalesce((select personalnr::text from personal p where lower(p.tgnummer) = lower($1) order by p.aktiv desc limit 1), '') $$;
+create function sp_get_funktionstelle_by_funktionstelle(funktionstelle varchar, out resultat varchar) language sql as $$
+  select coalesce((select funktionstellenr::text from funktionstelle f where lower(f.funktionsstelle) = lower($1) and f.aktiv limit 1), '') $$;
+-- The active function posts of a person: relation key, post key, Funktionsstelle, Bezeichnung
+create function sp_get_personal_funktionstelle(personalnr varchar, out rs refcursor) language plpgsql as $$
+begin
+  open rs for select b.personal_funktionstellenr as "Personal_FunktionStelleNr", f.funktionstellenr as "FunktionStelleNr", f.funktionsstelle as "Funktionsstelle", f.bezeichnung as "Bezeichnung"
+    from personal_funktionstelle b join funktionstelle f on f.funktionstellenr = b.funktionstellenr where b.personalnr = $1::int and b.aktiv order by 3;
+end $$;
+
+-- One row of the Personal-Excel: mutart E (Eintritt) or M (Mutation) creates or updates the person
+-- and assigns the function post; a person with another post gets "Multiple::" (the user chooses);
+-- A (Austritt) sets the person and its assignments inactive. "OK..." or "NOK..." (an error).
+create function update_personal_from_excel(tgnummer varchar, funktionstelle varchar, mutart varchar, name varchar, mutierer int, out resultat varchar) language plpgsql as $$
+declare p int; f int;
+begin
+  select personalnr into p from personal x where lower(x.tgnummer) = lower($1) order by x.aktiv desc limit 1;
+  if upper(mutart) = 'A' then
+    if p is null then resultat := 'NOK: ' || $1 || ': Person unbekannt'; return; end if;
+    update personal set aktiv = false, mutiert_am = now(), mutierer = $5 where personalnr = p;
+    update personal_funktionstelle set aktiv = false, mutiert_am = now(), mutierer = $5 where personalnr = p and aktiv;
+    resultat := 'OK: ' || $1 || ': Austritt'; return;
+  end if;
+  if upper(coalesce(mutart, '')) not in ('E', 'M') then resultat := 'NOK: ' || $1 || ': Mutationsart ' || coalesce(mutart, '') || ' unbekannt'; return; end if;
+  select funktionstellenr into f from funktionstelle x where lower(x.funktionsstelle) = lower($2) and x.aktiv limit 1;
+  if f is null then resultat := 'NOK: ' || $1 || ': Funktionsstelle ' || coalesce($2, '') || ' unbekannt'; return; end if;
+  if p is null then
+    insert into personal (personalnr, bezeichnung, beschreibung, tgnummer, name, sequenz, aktiv, erstellt_am, mutiert_am, mutierer)
+      values (nextval('dbkey_seq'), $4, '', $1, $4, 1, true, now(), now(), $5) returning personalnr into p;
+  else
+    update personal set name = $4, aktiv = true, mutiert_am = now(), mutierer = $5 where personalnr = p;
+  end if;
+  if exists (select from personal_funktionstelle where personalnr = p and funktionstellenr = f and aktiv) then
+    resultat := 'OK: ' || $1 || ': unverändert';
+  elsif exists (select from personal_funktionstelle where personalnr = p and aktiv) then
+    resultat := 'Multiple::' || $1 || ': ';
+  else
+    insert into personal_funktionstelle (personal_funktionstellenr, personalnr, funktionstellenr, beschreibung, sequenz, aktiv, erstellt_am, mutiert_am, mutierer)
+      values (nextval('dbkey_seq'), p, f, '', 1, true, now(), now(), $5);
+    resultat := 'OK: ' || $1 || ': Funktionsstelle ' || $2 || ' zugeordnet';
+  end if;
+end $$;
+
+-- One row of the Massen-Mutationen: cmd BEZEICHNUNG (f1 key, f2 new text), INAKTIV (f1 key) or
+-- BEZIEHUNG (f1 relation class as in ObjektBeziehung, f2 and f3 the keys of the two records)
+create function update_massendaten(cmd varchar, f1 varchar, f2 varchar, f3 varchar, f4 varchar, f5 varchar, f6 varchar, f7 varchar, f8 varchar, f9 varchar, f10 varchar,
+  f11 varchar, f12 varchar, f13 varchar, f14 varchar, f15 varchar, f16 varchar, f17 varchar, f18 varchar, f19 varchar, f20 varchar, mutierer int, out resultat varchar) language plpgsql as $$
+declare t text; k text; c text[];
+begin
+  if upper(cmd) in ('BEZEICHNUNG', 'INAKTIV') then
+    select lower(regexp_replace(o.typ, '([a-z])([A-Z])', '\1_\2')) into t from objekte o where o.id::text = trim(f1);
+    if t is null then resultat := 'NOK: ' || cmd || ': Datensatz ' || coalesce(f1, '') || ' unbekannt'; return; end if;
+    k := t || 'nr';
+    if upper(cmd) = 'BEZEICHNUNG' then
+      execute format('update %I set bezeichnung = $1, mutiert_am = now(), mutierer = $2 where %I = $3', t, k) using f2, mutierer, trim(f1)::int;
+    else
+      execute format('update %I set aktiv = false, mutiert_am = now(), mutierer = $1 where %I = $2', t, k) using mutierer, trim(f1)::int;
+    end if;
+    resultat := 'OK: ' || cmd || ' ' || f1; return;
+  elsif upper(cmd) = 'BEZIEHUNG' then
+    select lower(ob.objektname) into t from objektbeziehung ob where lower(ob.objektname) = lower(trim(f1)) limit 1;
+    if t is null then resultat := 'NOK: ' || cmd || ': Beziehung ' || coalesce(f1, '') || ' unbekannt'; return; end if;
+    select array_agg(column_name::text order by ordinal_position) into c from information_schema.columns where table_schema = 'public' and table_name = t;
+    execute format('insert into %I (%I, %I, %I, beschreibung, sequenz, aktiv, erstellt_am, mutiert_am, mutierer) values (nextval(''dbkey_seq''), $1, $2, '''', 1, true, now(), now(), $3)', t, c[1], c[2], c[3])
+      using trim(f2)::int, trim(f3)::int, mutierer;
+    resultat := 'OK: ' || cmd || ' ' || f1 || ' ' || f2 || ' ' || f3; return;
+  end if;
+  resultat := 'NOK: Befehl ' || coalesce(cmd, '') || ' unbekannt';
+end $$;

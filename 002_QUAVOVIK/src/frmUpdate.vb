@@ -25,7 +25,7 @@ Public Class frmUpdate
             ' A value of 1 in column 4 marks an active assignment, which starts checked. The item
             ' text joins columns 2 and 3 with " - ".
             If row.item(4) = 1 Then
-                s = Str(row.item(2)) + " - " + row.item(3)
+                s = row.item(2) & " - " & row.item(3)
                 clb.Items.Add(s, True)
             Else
                 s = row.item(2) & " - " & row.item(3)

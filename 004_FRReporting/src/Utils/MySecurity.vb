@@ -52,9 +52,7 @@ Namespace Utils
                     If row("SecurityObjectItem").ToString = "" Then
                         ctl.Enabled = Not row("gesperrt")
                     ElseIf TypeOf ctl Is ToolStrip Then
-                        For Each item As ToolStripItem In CType(ctl, ToolStrip).Items.Find(row("SecurityObjectItem").ToString, True)
-                            item.Enabled = Not row("gesperrt")
-                        Next
+                        Set_Item(CType(ctl, ToolStrip).Items, row("SecurityObjectItem").ToString, Not row("gesperrt"))
                     End If
                 Next
             Next
@@ -103,6 +101,16 @@ Namespace Utils
             bild.Dispose()
             Return datei
         End Function
+
+        ''' <summary>
+        ''' Enables or disables the item of this name among the items and their drop-downs.
+        ''' </summary>
+        Private Sub Set_Item(ByVal items As ToolStripItemCollection, ByVal Name As String, ByVal Enabled As Boolean)
+            For Each item As ToolStripItem In items
+                If item.Name = Name Then item.Enabled = Enabled
+                If TypeOf item Is ToolStripDropDownItem Then Set_Item(CType(item, ToolStripDropDownItem).DropDownItems, Name, Enabled)
+            Next
+        End Sub
 
         Public Function Check_DataObjectReadonly(ByVal Objekttyp As String) As Boolean
             Return Get_SecurityObjects("DataObject").Select("gesperrt = true").Any(Function(r) r("SecurityObject").ToString = Objekttyp)

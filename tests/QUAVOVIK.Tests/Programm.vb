@@ -1,0 +1,82 @@
+Imports System.Data.SqlClient
+Imports QUAVOVIK
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The program as a user starts it, on the test database: its Globals get the test connection,
+''' frmMain opens, and the dialogs that show meanwhile are answered as the test says.
+''' </summary>
+Module Programm
+    ''' <summary>
+    ''' The texts of the message dialogs (frmMsgBox) answered so far.
+    ''' </summary>
+    Public ReadOnly Meldungen As New List(Of String)
+
+    Public Sub Verbinden()
+        Globals.sConnectionString = ConnectionString
+        Globals.conn.sConnectionString = ConnectionString
+        TestDatabase.Connect()
+    End Sub
+
+    ''' <summary>
+    ''' Runs one statement on the test database and gives its first value.
+    ''' </summary>
+    Public Function Sql(ByVal text As String, ParamArray werte() As Object) As Object
+        Using c As New SqlConnection(ConnectionString)
+            c.Open()
+            Using cmd As New SqlCommand(text, c)
+                For i As Integer = 0 To werte.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, werte(i))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    Public Function Neuer_Mitarbeiter(ByVal tgnummer As String) As Integer
+        Return CInt(Sql("insert into mitarbeiter values (nextval('dbkey_seq'), 'Test', @p0, @p0) returning mitarbeiternr", tgnummer))
+    End Function
+
+    ''' <summary>
+    ''' Runs the action while a timer answers the login dialog with this Mitarbeiter (-1 cancels)
+    ''' and closes every frmMsgBox, keeping its text.
+    ''' </summary>
+    Public Sub Mit_Dialogen(ByVal mitarbeiternr As Integer, ByVal aktion As Action)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If TypeOf f Is frmLogin Then
+                        CType(f, frmLogin).Mitarbeiternr = mitarbeiternr
+                        f.DialogResult = If(mitarbeiternr > 0, DialogResult.OK, DialogResult.Cancel)
+                    ElseIf TypeOf f Is frmMsgBox Then
+                        Meldungen.Add(CType(f, frmMsgBox).txtmsg.Text)
+                        f.DialogResult = DialogResult.OK
+                    End If
+                Next
+            End Sub
+        t.Start()
+        Try
+            aktion()
+            Application.DoEvents()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Opens the main window as the program does at its start.
+    ''' </summary>
+    Public Function Starten(Optional ByVal mitarbeiternr As Integer = 1) As frmMain
+        Verbinden()
+        Dim frm As New frmMain
+        Mit_Dialogen(mitarbeiternr, Sub() frm.Show())
+        Return frm
+    End Function
+
+    Public Function Uebersicht(ByVal frm As frmMain) As frmUebersichtRE
+        Return frm.MdiChildren.OfType(Of frmUebersichtRE).First()
+    End Function
+End Module
