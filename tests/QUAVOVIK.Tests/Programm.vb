@@ -79,4 +79,39 @@ Module Programm
     Public Function Uebersicht(ByVal frm As frmMain) As frmUebersichtRE
         Return frm.MdiChildren.OfType(Of frmUebersichtRE).First()
     End Function
+
+    ''' <summary>
+    ''' The node with this key (a record) or this text (a root) in the tree.
+    ''' </summary>
+    Public Function Finde(ByVal nodes As DevComponents.AdvTree.NodeCollection, ByVal key As Object) As DevComponents.AdvTree.Node
+        For Each n As DevComponents.AdvTree.Node In nodes
+            If n.Tag.ToString = key.ToString OrElse (n.Parent Is Nothing AndAlso n.Text = key.ToString) Then Return n
+            Dim gefunden = Finde(n.Nodes, key)
+            If gefunden IsNot Nothing Then Return gefunden
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' A new active record of one of the object tables, under this parent (Nothing: none).
+    ''' </summary>
+    Public Function Neuer_Datensatz(ByVal tabelle As String, ByVal bezeichnung As String, Optional ByVal parent As Object = Nothing) As Integer
+        Return CInt(Sql("insert into " & tabelle & " (" & tabelle & "nr, parentid, bezeichnung, beschreibung, sequenz, aktiv, erstellt_am, mutiert_am, mutierer) " &
+                        "values (nextval('dbkey_seq'), @p0, @p1, '', 1, true, now(), now(), 1) returning " & tabelle & "nr", If(parent, DBNull.Value), bezeichnung))
+    End Function
+
+    ''' <summary>
+    ''' Calls a protected event method of a control, as the framework does for a user's action.
+    ''' </summary>
+    Public Sub Ereignis(ByVal ctl As Control, ByVal methode As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(methode, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {e})
+    End Sub
+
+    ''' <summary>
+    ''' The drag data of a tree node dropped at the middle of this node of this tree (or control).
+    ''' </summary>
+    Public Function Ziehen(ByVal node As DevComponents.AdvTree.Node, ByVal ziel As Control, ByVal punkt As Point) As DragEventArgs
+        Dim p = ziel.PointToScreen(punkt)
+        Return New DragEventArgs(New DataObject("DevComponents.AdvTree.Node", node), 0, p.X, p.Y, DragDropEffects.All, DragDropEffects.Move)
+    End Function
 End Module
