@@ -21,8 +21,8 @@ Namespace Global._AllgMainObjekte
         Public Property Mitarbeiternr As Integer
 
         Private Datenklasse As New DataClass
-        Private WithEvents cbZiel As New ComboBox With {.Dock = DockStyle.Top, .DropDownStyle = ComboBoxStyle.DropDownList}
-        Private WithEvents btnErstellen As New Button With {.Dock = DockStyle.Top, .Text = "Beziehung erstellen"}
+        Friend WithEvents cbZiel As New ComboBox With {.Dock = DockStyle.Top, .DropDownStyle = ComboBoxStyle.DropDownList}
+        Friend WithEvents btnErstellen As New Button With {.Dock = DockStyle.Top, .Text = "Beziehung erstellen"}
         Private lblQuelle As New Label With {.Dock = DockStyle.Top, .Height = 30}
         Friend WithEvents C1Beziehungen As New C1.Win.C1TrueDBGrid.C1TrueDBGrid With {.Dock = DockStyle.Fill, .AllowUpdate = False}
 
