@@ -319,6 +319,17 @@ Namespace C1.Win.C1TrueDBGrid
             End Set
         End Property
 
+        ' A table bound with its own name as DataMember is the list itself.
+        Public Shadows Property DataMember As String
+            Get
+                Return MyBase.DataMember
+            End Get
+            Set(value As String)
+                If TypeOf DataSource Is DataTable AndAlso CType(DataSource, DataTable).TableName = value Then value = ""
+                MyBase.DataMember = value
+            End Set
+        End Property
+
         Public Function Splits(index As Integer) As Split
             Return New Split(Me)
         End Function

@@ -12,6 +12,10 @@ Module Programm
     ''' The texts of the message dialogs (frmMsgBox) answered so far.
     ''' </summary>
     Public ReadOnly Meldungen As New List(Of String)
+    ''' <summary>
+    ''' The answer to a MsgBox, and the file a file dialog chooses.
+    ''' </summary>
+    Public Antwort As DialogResult = DialogResult.Yes
 
     Public Sub Verbinden()
         Globals.sConnectionString = ConnectionString
@@ -53,13 +57,18 @@ Module Programm
                     ElseIf TypeOf f Is frmMsgBox Then
                         Meldungen.Add(CType(f, frmMsgBox).txtmsg.Text)
                         f.DialogResult = DialogResult.OK
+                    ElseIf f.Modal AndAlso f.GetType.Assembly Is GetType(Form).Assembly Then
+                        Meldungen.Add(f.GetType.Name & ": " & f.Text)
+                        f.DialogResult = If(f.GetType.Name = "MessageBoxForm", Antwort, DialogResult.OK)
                     End If
                 Next
             End Sub
         t.Start()
         Try
             aktion()
-            Application.DoEvents()
+            For i As Integer = 1 To 5
+                Application.DoEvents()
+            Next
         Finally
             t.Stop()
             t.Dispose()
@@ -104,7 +113,7 @@ Module Programm
     ''' Calls a protected event method of a control, as the framework does for a user's action.
     ''' </summary>
     Public Sub Ereignis(ByVal ctl As Control, ByVal methode As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(methode, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {e})
+        ctl.GetType().GetMethod(methode, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {e})
     End Sub
 
     ''' <summary>
