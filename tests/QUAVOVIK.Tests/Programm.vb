@@ -16,6 +16,11 @@ Module Programm
     ''' The answer to a MsgBox, and the file a file dialog chooses.
     ''' </summary>
     Public Antwort As DialogResult = DialogResult.Yes
+    ''' <summary>
+    ''' The text an InputBox gets, and what a test does with the other modal forms of the program.
+    ''' </summary>
+    Public Eingabe As String = ""
+    Public Bearbeiten As Action(Of Form)
 
     Public Sub Verbinden()
         Globals.sConnectionString = ConnectionString
@@ -57,6 +62,11 @@ Module Programm
                     ElseIf TypeOf f Is frmMsgBox Then
                         Meldungen.Add(CType(f, frmMsgBox).txtmsg.Text)
                         f.DialogResult = DialogResult.OK
+                    ElseIf f.Modal AndAlso f.GetType.Assembly Is GetType(Microsoft.VisualBasic.Interaction).Assembly Then
+                        Texte(f).First().Text = Eingabe
+                        f.DialogResult = DialogResult.OK
+                    ElseIf f.Modal AndAlso f.GetType.Assembly IsNot GetType(Form).Assembly AndAlso Bearbeiten IsNot Nothing Then
+                        Bearbeiten(f)
                     ElseIf f.Modal AndAlso f.GetType.Assembly Is GetType(Form).Assembly Then
                         Meldungen.Add(f.GetType.Name & ": " & f.Text)
                         f.DialogResult = If(f.GetType.Name = "MessageBoxForm", Antwort, DialogResult.OK)
@@ -74,6 +84,10 @@ Module Programm
             t.Dispose()
         End Try
     End Sub
+
+    Private Function Texte(ByVal ctl As Control) As IEnumerable(Of TextBox)
+        Return ctl.Controls.OfType(Of TextBox).Concat(ctl.Controls.Cast(Of Control).SelectMany(Function(c) Texte(c)))
+    End Function
 
     ''' <summary>
     ''' Opens the main window as the program does at its start.
