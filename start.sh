@@ -9,4 +9,4 @@ trap 'kill "$(cat /tmp/quavovik-sqlserver-14330.pid)" 2>/dev/null || true' EXIT
 dotnet build QUAVOVIK.slnx -nologo -v q -clp:ErrorsOnly
 export MONO_IOMAP=all
 exe=002_QUAVOVIK/src/bin/Debug/net48/QUAVOVIK.exe
-if [ -n "${DISPLAY:-}" ]; then mono "$exe"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$exe"; fi
+if [ -n "${DISPLAY:-}" ]; then LANG=de_CH.UTF-8 mono "$exe"; else LANG=de_CH.UTF-8 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$exe"; fi

@@ -17,7 +17,8 @@ Module Programm
     ''' </summary>
     Public Antwort As DialogResult = DialogResult.Yes
     ''' <summary>
-    ''' The text an InputBox gets, and what a test does with the other modal forms of the program.
+    ''' The text an InputBox (a plain Form here) gets, and what a test does with the other modal
+    ''' forms of the program.
     ''' </summary>
     Public Eingabe As String = ""
     Public Bearbeiten As Action(Of Form)
@@ -62,7 +63,7 @@ Module Programm
                     ElseIf TypeOf f Is frmMsgBox Then
                         Meldungen.Add(CType(f, frmMsgBox).txtmsg.Text)
                         f.DialogResult = DialogResult.OK
-                    ElseIf f.Modal AndAlso f.GetType.Assembly Is GetType(Microsoft.VisualBasic.Interaction).Assembly Then
+                    ElseIf f.Modal AndAlso f.GetType() Is GetType(Form) Then
                         Texte(f).First().Text = Eingabe
                         f.DialogResult = DialogResult.OK
                     ElseIf f.Modal AndAlso f.GetType.Assembly IsNot GetType(Form).Assembly AndAlso Bearbeiten IsNot Nothing Then
