@@ -52,7 +52,7 @@ Public Class frmUebersicht
         InitializeComponent()
 
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
-        KeyValue = Keyvalue
+        Me.KeyValue = Keyvalue
         Datenklasse.Mitarbeiternr = clsmitarbeiter.iMitarbeiternr.Value
         Datenklasse.ConnectionString = sConnectionString
     End Sub
@@ -586,7 +586,7 @@ Public Class frmUebersicht
 
     End Sub
 
-    Private Sub evh_Strucktur_Changed(ByVal keyvalue As Integer) Handles evh.Strucktur_Changed
+    Private Sub evh_Strucktur_Changed(ByVal keyvalue As Integer, ByVal treehandle As Integer) Handles evh.Strucktur_Changed
         Try
             ' Both branches reselect the node that was selected before. keyvalue itself is used
             ' only when nothing was selected and the exception path runs.

@@ -5,9 +5,11 @@
 ' (SelectedCols), FetchRowStyle colours the rows after each binding, FetchScrollTips shows a tip
 ' while scrolling, ExportToDelimitedFile writes the visible rows, PrintInfo.PrintPreview shows
 ' the grid in the print preview, SaveLayout/LoadLayout keep the column widths and order in a file.
-' FilterBar is kept, not drawn.
+' With FilterBar each column header holds a text box; the rows shown are those whose values contain
+' the texts typed there.
 Imports System.ComponentModel
 Imports System.Drawing.Printing
+Imports System.Text.RegularExpressions
 
 Namespace C1.Win.C1TrueDBGrid
 
@@ -277,6 +279,7 @@ Namespace C1.Win.C1TrueDBGrid
         Private m_bookmark As Integer
         Private ReadOnly m_selectedcols As New List(Of C1DataColumn)
         Private ReadOnly m_tip As New ToolTip
+        Private ReadOnly m_filter As New List(Of TextBox)
 
         Public Event FetchRowStyle(sender As Object, e As FetchRowStyleEventArgs)
         Public Event FetchScrollTips(sender As Object, e As FetchScrollTipsEventArgs)
@@ -396,6 +399,7 @@ Namespace C1.Win.C1TrueDBGrid
 
         Protected Overrides Sub OnDataBindingComplete(e As DataGridViewBindingCompleteEventArgs)
             MyBase.OnDataBindingComplete(e)
+            If FilterBar Then Filterleiste()
             If AlternatingRows Then AlternatingRowsDefaultCellStyle.BackColor = Color.AliceBlue
             If Not FetchRowStyles Then Exit Sub
             For i As Integer = 0 To Rows.Count - 1
@@ -406,8 +410,49 @@ Namespace C1.Win.C1TrueDBGrid
             Next
         End Sub
 
+        ' One text box per column, in the lower half of its header.
+        Private Sub Filterleiste()
+            If m_filter.Select(Function(t) CStr(t.Tag)).SequenceEqual(MyBase.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Name)) Then Exit Sub
+            For Each t In m_filter
+                Controls.Remove(t)
+            Next
+            m_filter.Clear()
+            ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
+            ColumnHeadersHeight = 46
+            ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
+            For Each c As DataGridViewColumn In MyBase.Columns
+                Dim t As New TextBox With {.Tag = c.Name}
+                AddHandler t.TextChanged, AddressOf Filtern
+                Controls.Add(t)
+                m_filter.Add(t)
+            Next
+            Filter_Lage()
+        End Sub
+
+        Private Sub Filter_Lage()
+            For Each t In m_filter
+                Dim r = GetCellDisplayRectangle(MyBase.Columns(CStr(t.Tag)).Index, -1, False)
+                t.Visible = r.Width > 4
+                t.SetBounds(r.X + 1, r.Bottom - 22, r.Width - 2, 20)
+            Next
+        End Sub
+
+        ' Keeps the rows of the bound view whose values contain every text typed.
+        Private Sub Filtern(sender As Object, e As EventArgs)
+            Dim view = TryCast(CType(BindingContext(DataSource, DataMember), CurrencyManager).List, DataView)
+            If view Is Nothing Then Exit Sub
+            view.RowFilter = String.Join(" AND ", m_filter.Where(Function(t) t.Text <> "").Select(
+                Function(t) "Convert([" & CStr(t.Tag) & "], 'System.String') LIKE '%" & Regex.Replace(t.Text.Replace("'", "''"), "[\[\]*%]", "[$0]") & "%'"))
+        End Sub
+
+        Protected Overrides Sub OnColumnWidthChanged(e As DataGridViewColumnEventArgs)
+            MyBase.OnColumnWidthChanged(e)
+            Filter_Lage()
+        End Sub
+
         Protected Overrides Sub OnScroll(e As ScrollEventArgs)
             MyBase.OnScroll(e)
+            Filter_Lage()
             If Not ScrollTips Then Exit Sub
             Dim args As New FetchScrollTipsEventArgs With {.ColIndex = Math.Max(FirstDisplayedScrollingColumnIndex, 0), .Row = Math.Max(FirstDisplayedScrollingRowIndex, 0)}
             args.ScrollBar = If(e.ScrollOrientation = ScrollOrientation.HorizontalScroll, ScrollBarEnum.Horizontal, ScrollBarEnum.Vertical)

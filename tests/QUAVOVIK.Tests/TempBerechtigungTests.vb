@@ -48,11 +48,11 @@ Public Class TempBerechtigungTests
     End Sub
 
     <Fact>
-    Public Sub The_export_writes_the_visible_rows_to_a_workbook_or_else_to_a_delimited_file()
+    Public Sub The_export_writes_the_rows_the_filter_leaves_to_a_workbook_or_else_to_a_delimited_file()
         Dim sichtbar = Mit_Termin(10), versteckt = Mit_Termin(11)
         Oeffnen()
-        tb.C1Daten.Bookmark = Zeile(sichtbar).Index
-        Zeile(versteckt).Visible = False
+        tb.C1Daten.Controls.OfType(Of TextBox).Single(Function(t) CStr(t.Tag) = "Funktionstellenr").Text = sichtbar.ToString
+        Assert.Null(Zeile(versteckt))
         Dim datei = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))
         For Each endung In {".xlsx", ".csv"}
             tb.SaveFileDialog1.FileName = datei & endung
