@@ -222,8 +222,11 @@ Namespace C1.Win.C1TrueDBGrid
             End Set
         End Property
 
+        ' As wide as its title and its values.
         Public Sub AutoSize()
-            column.Width = column.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+            Dim grid = column.DataGridView
+            Dim texte = grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(column.Index).FormattedValue)).Concat({column.HeaderText})
+            column.Width = texte.Max(Function(t) TextRenderer.MeasureText(t, grid.Font).Width) + 12
         End Sub
     End Class
 
@@ -418,7 +421,7 @@ Namespace C1.Win.C1TrueDBGrid
             Next
             m_filter.Clear()
             ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
-            ColumnHeadersHeight = 46
+            ColumnHeadersHeight = 50
             ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.TopLeft
             For Each c As DataGridViewColumn In MyBase.Columns
                 Dim t As New TextBox With {.Tag = c.Name}
