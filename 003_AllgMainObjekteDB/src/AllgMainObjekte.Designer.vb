@@ -57,7 +57,7 @@ Namespace Global._AllgMainObjekte
                 {"Kontakt", Me.txtKontakt}, {"Termin", Me.dtpTermin}, {Me.btnSpeichern, Me.lblMutierer}}
             For i As Integer = 0 To zeilen.GetUpperBound(0)
                 Dim beschriftung As System.Windows.Forms.Control = TryCast(zeilen(i, 0), System.Windows.Forms.Control)
-                If beschriftung Is Nothing Then beschriftung = New System.Windows.Forms.Label With {.Text = zeilen(i, 0)}
+                If beschriftung Is Nothing Then beschriftung = New System.Windows.Forms.Label With {.Text = zeilen(i, 0), .AutoSize = True}
                 beschriftung.Anchor = System.Windows.Forms.AnchorStyles.Left
                 Dim feld As System.Windows.Forms.Control = zeilen(i, 1)
                 If Not TypeOf feld Is System.Windows.Forms.Label Then feld.Anchor = System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
