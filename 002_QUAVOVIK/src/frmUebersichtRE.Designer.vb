@@ -120,6 +120,7 @@ Partial Class frmUebersichtRE
         '
         Me.ToolStriptxtSuche.Name = "ToolStriptxtSuche"
         Me.ToolStriptxtSuche.Size = New System.Drawing.Size(227, 25)
+        Me.ToolStriptxtSuche.TextBox.MinimumSize = New System.Drawing.Size(227, 0)
         '
         'TSBtnSuche
         '

@@ -504,7 +504,7 @@ Public Class frmUebersichtRE
         End If
         ncol.Clear()
         ' Any selection disables deletion again. The read-only check below then sets both items
-        ' and overrides this step and the one above, unless it throws.
+        ' and overrides this step, unless it throws; a root stays without deletion.
         If TreeStruktur.SelectedNodes.Count > 0 Then
             ElementLöschenToolStripMenuItem.Enabled = False
         End If
@@ -529,7 +529,7 @@ Public Class frmUebersichtRE
                 ElementLöschenToolStripMenuItem.Enabled = False
             Else
                 NeuesElementToolStripMenuItem.Enabled = True
-                ElementLöschenToolStripMenuItem.Enabled = True
+                ElementLöschenToolStripMenuItem.Enabled = TreeStruktur.SelectedNode.Tag >= 0
             End If
         Catch
         End Try

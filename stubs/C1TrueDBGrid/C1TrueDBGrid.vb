@@ -2,7 +2,7 @@
 ' library. It has only the members that QUAVOVIK calls, built on WinForms' DataGridView: the
 ' columns come from the data source (the designer's PropBag layout is kept, not read), the
 ' current row (Bookmark) feeds Columns(...).Value, a click on a column header selects that column
-' (SelectedCols), FetchRowStyle colours the rows after each binding, FetchScrollTips shows a tip
+' (SelectedCols), FetchRowStyle colours each row as it is painted, FetchScrollTips shows a tip
 ' while scrolling, ExportToDelimitedFile writes the visible rows, PrintInfo.PrintPreview shows
 ' the grid in the print preview, SaveLayout/LoadLayout keep the column widths and order in a file.
 ' With FilterBar each column header holds a text box; the rows shown are those whose values contain
@@ -340,12 +340,14 @@ Namespace C1.Win.C1TrueDBGrid
             Return New Split(Me)
         End Function
 
-        ' The current row; setting it moves the grid's current cell there.
+        ' The current row; setting it moves the grid's current cell there. A row that isn't there
+        ' (RowContaining's -1) moves nothing.
         Public Property Bookmark As Integer
             Get
                 Return m_bookmark
             End Get
             Set(value As Integer)
+                If value < 0 OrElse value >= Rows.Count Then Exit Property
                 m_bookmark = value
                 Dim cell = Rows(value).Cells.Cast(Of DataGridViewCell).FirstOrDefault(Function(c) c.Visible)
                 If cell IsNot Nothing AndAlso IsHandleCreated Then CurrentCell = cell
@@ -404,13 +406,17 @@ Namespace C1.Win.C1TrueDBGrid
             MyBase.OnDataBindingComplete(e)
             If FilterBar Then Filterleiste()
             If AlternatingRows Then AlternatingRowsDefaultCellStyle.BackColor = Color.AliceBlue
-            If Not FetchRowStyles Then Exit Sub
-            For i As Integer = 0 To Rows.Count - 1
-                Dim args As New FetchRowStyleEventArgs With {.Row = i}
+        End Sub
+
+        ' A row asks for its style whenever it is painted, so the colours follow the filter.
+        Protected Overrides Sub OnRowPrePaint(e As DataGridViewRowPrePaintEventArgs)
+            If FetchRowStyles Then
+                Dim args As New FetchRowStyleEventArgs With {.Row = e.RowIndex}
                 RaiseEvent FetchRowStyle(Me, args)
-                Rows(i).DefaultCellStyle.ForeColor = args.CellStyle.ForeColor
-                Rows(i).DefaultCellStyle.BackColor = args.CellStyle.BackColor
-            Next
+                Rows(e.RowIndex).DefaultCellStyle.ForeColor = args.CellStyle.ForeColor
+                Rows(e.RowIndex).DefaultCellStyle.BackColor = args.CellStyle.BackColor
+            End If
+            MyBase.OnRowPrePaint(e)
         End Sub
 
         ' One text box per column, in the lower half of its header.

@@ -28,10 +28,20 @@ Public Class TempBerechtigungTests
         Return tb.C1Daten.Rows.Cast(Of DataGridViewRow).SingleOrDefault(Function(r) r.Cells("Funktionstellenr").Value.ToString = key.ToString)
     End Function
 
+    ''' <summary>
+    ''' Types into the filter bar above this column, then lets the grid paint its rows.
+    ''' </summary>
+    Private Sub Filtern(ByVal spalte As String, ByVal text As String)
+        tb.C1Daten.Controls.OfType(Of TextBox).Single(Function(t) CStr(t.Tag) = spalte).Text = text
+        tb.C1Daten.Refresh()
+        Application.DoEvents()
+    End Sub
+
     <Fact>
-    Public Sub Rows_are_coloured_by_their_Termin_and_Inaktivieren_removes_one()
+    Public Sub Rows_are_coloured_by_their_Termin_also_after_a_filter_and_Inaktivieren_removes_one()
         Dim gueltig = Mit_Termin(30), bald = Mit_Termin(3), abgelaufen = Mit_Termin(-2)
         Oeffnen()
+        Filtern("Funktionstellenr", "")
         Dim s = Global.QUAVOVIK.My.MySettings.Default
         Assert.Equal(ColorTranslator.FromHtml(s.Foreground_gueltig), Zeile(gueltig).DefaultCellStyle.ForeColor)
         Assert.Equal({ColorTranslator.FromHtml(s.Foreground_vor_ablauf), ColorTranslator.FromHtml(s.Background_vor_ablauf)},
@@ -39,6 +49,10 @@ Public Class TempBerechtigungTests
         Assert.Equal({ColorTranslator.FromHtml(s.Foreground_abgelaufen), ColorTranslator.FromHtml(s.Background_abgelaufen)},
                      {Zeile(abgelaufen).DefaultCellStyle.ForeColor, Zeile(abgelaufen).DefaultCellStyle.BackColor})
         Assert.Equal("Objekt-Nr.", tb.C1Daten.Columns("Funktionstellenr").Caption)
+        Filtern("Funktionstellenr", abgelaufen.ToString)
+        Assert.Equal({ColorTranslator.FromHtml(s.Foreground_abgelaufen), ColorTranslator.FromHtml(s.Background_abgelaufen)},
+                     {Zeile(abgelaufen).DefaultCellStyle.ForeColor, Zeile(abgelaufen).DefaultCellStyle.BackColor})
+        Filtern("Funktionstellenr", "")
 
         tb.C1Daten.Bookmark = Zeile(abgelaufen).Index
         Antwort = DialogResult.Yes
@@ -51,7 +65,7 @@ Public Class TempBerechtigungTests
     Public Sub The_export_writes_the_rows_the_filter_leaves_to_a_workbook_or_else_to_a_delimited_file()
         Dim sichtbar = Mit_Termin(10), versteckt = Mit_Termin(11)
         Oeffnen()
-        tb.C1Daten.Controls.OfType(Of TextBox).Single(Function(t) CStr(t.Tag) = "Funktionstellenr").Text = sichtbar.ToString
+        Filtern("Funktionstellenr", sichtbar.ToString)
         Assert.Null(Zeile(versteckt))
         Dim datei = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))
         For Each endung In {".xlsx", ".csv"}

@@ -42,8 +42,9 @@ Public Class UebersichtTests
         Dim erster = Neuer_Datensatz("server", text & " eins")
         Dim zweiter = Neuer_Datensatz("server", text & " zwei")
         Oeffnen()
+        Assert.True(re.ToolStriptxtSuche.Bounds.Width >= 227 AndAlso re.TSBtnSuche.Bounds.Left >= re.ToolStriptxtSuche.Bounds.Right)
         re.ToolStriptxtSuche.Text = text
-        re.TSBtnSuche_Click(Nothing, EventArgs.Empty)
+        Ereignis(re.ToolStriptxtSuche.TextBox, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Assert.Equal(erster.ToString, re.TreeStruktur.SelectedNode.Tag.ToString)
         re.TSBtnNext.PerformClick()
         Assert.Equal(zweiter.ToString, re.TreeStruktur.SelectedNode.Tag.ToString)
@@ -57,7 +58,26 @@ Public Class UebersichtTests
         Dim dt = CType(suche.C1Suchresultat.DataSource, DataTable)
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal("Server", dt.Rows(0)(1))
+        ' A mouse-down below the rows keeps the current row.
+        suche.C1Suchresultat.Bookmark = 1
+        Ereignis(suche.C1Suchresultat, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, suche.C1Suchresultat.Height - 3, 0))
+        Assert.Equal(1, suche.C1Suchresultat.Bookmark)
+        Assert.True(suche.Visible)
         suche.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub The_context_menu_offers_delete_on_a_record_but_not_on_its_type_root()
+        Dim key = Neuer_Datensatz("server", "Kontext")
+        Oeffnen()
+        For Each fall In {New With {.Knoten = CObj("Server"), .Loeschen = False}, New With {.Knoten = CObj(key), .Loeschen = True}}
+            Dim node = Finde(re.TreeStruktur.Nodes, fall.Knoten)
+            node.EnsureVisible()
+            Ereignis(re.TreeStruktur, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, node.Bounds.X + 5, node.Bounds.Y + node.Bounds.Height \ 2, 0))
+            Ereignis(re.ctxMenuTree, "OnOpening", New ComponentModel.CancelEventArgs)
+            Assert.True(re.NeuesElementToolStripMenuItem.Enabled)
+            Assert.Equal(fall.Loeschen, re.ElementLöschenToolStripMenuItem.Enabled)
+        Next
     End Sub
 
     <Fact>
