@@ -68,9 +68,12 @@ Public Class frmAuswertung
         Extension = SavePath & ".xls"
 
         ' The file written at SavePath is renamed to end in ".xls" so that Process.Start opens it
-        ' with the program registered for that extension.
+        ' with the program registered for that extension; without one it stays in the tmp folder.
         Rename(SavePath, Extension)
-        Process.Start(Extension)
+        Try
+            Process.Start(Extension)
+        Catch
+        End Try
 
         Cursor = Cursors.Default
     End Sub

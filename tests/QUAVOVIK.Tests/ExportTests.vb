@@ -13,7 +13,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub Export_Excel_of_a_person_gives_one_row_per_relation_with_the_persons_texts()
+    Public Sub Export_Excel_of_a_person_gives_one_row_per_relation_with_the_persons_texts_and_its_Excel_button_writes_them()
         Dim person = CInt(Sql("insert into personal values (nextval('dbkey_seq'), null, 'P', 'Person', 'tgexp', 'Export', 1, true, now(), now(), 1) returning personalnr"))
         Dim a = Neuer_Datensatz("plattform", "Exp-A")
         Dim b = Neuer_Datensatz("plattform", "Exp-B")
@@ -34,6 +34,15 @@ Public Class ExportTests
             Assert.Equal("Export", r("Name"))
             Assert.Equal("Plattform", r("Typ"))
         Next
+
+        Dim ordner = Globals.clsapplication.sTmp_filepath.Value
+        IO.Directory.CreateDirectory(ordner)
+        Dim vorher = IO.Directory.GetFiles(ordner, "*.xls")
+        aus.TSBtnExcelExport.PerformClick()
+        Assert.True(aus.Visible)
+        Assert.Equal(Cursors.Default, aus.Cursor)
+        Dim gelesen = New XLSLib.clsXLSLib().Get_Excel(IO.Directory.GetFiles(ordner, "*.xls").Except(vorher).Single(), True)
+        Assert.Equal(t.Rows.Cast(Of DataRow).Select(Function(r) r("ID").ToString), gelesen.Rows.Cast(Of DataRow).Select(Function(r) r("ID").ToString))
     End Sub
 
     <Fact>
@@ -53,11 +62,7 @@ Public Class ExportTests
 
         Ereignis(aus.C1Daten, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(1, -1, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
         aus.SpalteLöschenToolStripMenuItem.PerformClick()
-        Try
-            aus.TSBtnExcelExport.PerformClick()
-        Catch ex As ComponentModel.Win32Exception
-            ' No program is registered to open the workbook here; it is written all the same.
-        End Try
+        aus.TSBtnExcelExport.PerformClick()
 
         Dim datei = IO.Directory.GetFiles(ordner, "*.xls").Single()
         Dim gelesen = New XLSLib.clsXLSLib().Get_Excel(datei, True)
