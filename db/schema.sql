@@ -292,11 +292,13 @@ create function tsql_where(sqlwhere text) returns text language sql immutable as
     'convert\(\s*datetime\s*,\s*(''[^'']*'')\s*,\s*104\s*\)', 'to_timestamp(\1, ''DD.MM.YYYY HH24:MI:SS'')::timestamp', 'gi')
 $$;
 
--- Value lists for report criteria (Feldbezug SP_<type>): the active records of one type
+-- Value lists for report criteria (Feldbezug SP_<type>): the active records of one type. The key
+-- is text, as the report form hands it on (frmDataSelect, the text-to-key list), since Mono's
+-- ComboBox finds a SelectedValue only among values of its own type.
 do $$ declare t text; begin
   foreach t in array array['Berechtigung', 'Funktionstelle', 'Personal', 'Plattform', 'Server', 'VerwaltungDurch', 'VerwaltungMit'] loop
     execute format('create function %I(out rs refcursor) language plpgsql as $f$ begin
-      open rs for select id as "KeyValue", bezeichnung as "Bezeichnung", concat_ws(%L, bezeichnung, beschreibung) as "Searchvalue1" from objekte where typ = %L and aktiv order by 2;
+      open rs for select id::varchar as "KeyValue", bezeichnung as "Bezeichnung", concat_ws(%L, bezeichnung, beschreibung) as "Searchvalue1" from objekte where typ = %L and aktiv order by 2;
     end $f$', 'sp_' || lower(t), ' ', t);
   end loop;
 end $$;
@@ -333,7 +335,7 @@ begin
     insert into personal (personalnr, bezeichnung, beschreibung, tgnummer, name, sequenz, aktiv, erstellt_am, mutiert_am, mutierer)
       values (nextval('dbkey_seq'), $4, '', $1, $4, 1, true, now(), now(), $5) returning personalnr into p;
   else
-    update personal set name = $4, aktiv = true, mutiert_am = now(), mutierer = $5 where personalnr = p;
+    update personal set name = $4, bezeichnung = $4, aktiv = true, mutiert_am = now(), mutierer = $5 where personalnr = p;
   end if;
   if exists (select from personal_funktionstelle where personalnr = p and funktionstellenr = f and aktiv) then
     resultat := 'OK: ' || $1 || ': unverändert';

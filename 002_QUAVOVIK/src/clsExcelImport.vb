@@ -386,11 +386,11 @@ Public Class clsExcelImport
         If frm.DialogResult = System.Windows.Forms.DialogResult.Abort Then
             Resultattext = vbNewLine & "NOK: " & Resultattext & "Manueller Abgleich durch Benutzer abgebrochen"
         Else
-            Dim clsFunBez As New _DataClass.db.Personal_FunktionStelle
-            clsFunBez.sConnectionString = Globals.sConnectionString
             ' Item i of the checklist must match row i of tabFunkTelle. The list order and the
             ' table order have to stay the same.
             For i = 0 To frm.clb.Items.Count - 1
+                Dim clsFunBez As New _DataClass.db.Personal_FunktionStelle
+                clsFunBez.sConnectionString = Globals.sConnectionString
                 clsFunBez.Update_Data(tabFunkTelle.Rows(i).Item(0), clsPers.iPersonalnr.Value, tabFunkTelle.Rows(i).Item(1), (frm.clb.GetItemCheckState(i)))
             Next
             Resultattext = vbNewLine & "OK:  " & Resultattext & "Manueller Abgleich durchgeführt"

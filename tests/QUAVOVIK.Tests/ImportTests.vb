@@ -81,13 +81,13 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub A_Multiple_result_applies_the_posts_chosen_in_frmUpdate()
+    Public Sub A_Multiple_result_applies_the_posts_chosen_in_frmUpdate_and_a_Mutation_renames_the_person()
         Dim alt = Stelle("FA" & Guid.NewGuid.ToString("N").Substring(0, 8))
         Dim fsNeu = "FN" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Dim neu = Stelle(fsNeu)
         Dim tg = "m" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Dim person = CInt(Sql("insert into personal values (nextval('dbkey_seq'), null, 'P', '', @p0, 'Wechsel', 1, true, now(), now(), 1) returning personalnr", tg))
-        Sql("insert into personal_funktionstelle values (nextval('dbkey_seq'), @p0, @p1, '', 1, true, now(), now(), 1, null)", person, alt)
+        Dim person = CInt(Sql("insert into personal values (nextval('dbkey_seq'), null, 'Alt', '', @p0, 'Alt', 1, true, now(), now(), 1) returning personalnr", tg))
+        Dim altzuordnung = CInt(Sql("insert into personal_funktionstelle values (nextval('dbkey_seq'), @p0, @p1, '', 1, true, now(), now(), 1, null) returning personal_funktionstellenr", person, alt))
         Bearbeiten = Sub(f)
                          Dim auswahl = CType(f, frmUpdate).clb
                          auswahl.SetItemChecked(0, False)
@@ -97,7 +97,9 @@ Public Class ImportTests
         Dim log = Protokoll(Sub() Laden(Csv("TG;Name;FS;Text;Art", tg & ";Wechsel;" & fsNeu & ";;M")).Update_Data())
 
         Assert.Contains("Manueller Abgleich durchgeführt", log)
+        Assert.Equal(alt & ":f", Sql("select concat(funktionstellenr, ':', aktiv) from personal_funktionstelle where personal_funktionstellenr = @p0", altzuordnung))
         Assert.Equal({neu}, CStr(Sql("select string_agg(funktionstellenr::text, ',') from personal_funktionstelle where personalnr = @p0 and aktiv", person)).Split(","c).Select(AddressOf Integer.Parse))
+        Assert.Equal("Wechsel Wechsel", Sql("select name || ' ' || bezeichnung from personal where personalnr = @p0", person))
     End Sub
 
     <Fact>

@@ -77,6 +77,44 @@ Public Class ReportTests
         Assert.Equal(4, Tabelle().Rows.Count)
     End Sub
 
+    ''' <summary>
+    ''' F1 in the value box of row 1, a double click on the record's row in frmDataSelect, then
+    ''' the user leaves the box.
+    ''' </summary>
+    Private Sub F1_Auswahl(ByVal key As Integer)
+        Bearbeiten = Sub(f)
+                         Dim auswahl = CType(f, _FRReporting.frmDataSelect).C1Daten
+                         auswahl.Bookmark = auswahl.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells(0).Value.ToString = key.ToString).Index
+                         Ereignis(auswahl, "OnDoubleClick", EventArgs.Empty)
+                     End Sub
+        Mit_Dialogen(1, Sub() Ereignis(rs.cbvalue1, "OnKeyDown", New KeyEventArgs(Keys.F1)))
+        Bearbeiten = Nothing
+        Ereignis(rs.cbvalue1, "OnLeave", EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub A_value_picked_with_F1_selects_the_same_rows_as_the_same_record_picked_from_the_list()
+        Dim text = "F" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim alpha = Neuer_Datensatz("plattform", text & " Alpha")
+        Dim beta = Neuer_Datensatz("plattform", text & " Beta")
+        Dim nr = Neuer_Report("select plattformnr, bezeichnung from plattform", "SQL", {"Plattform", "INTEGER;VARCHAR", "plattformnr;bezeichnung"})
+        Programm.Sql("update auswertungparameter set feldbezug = 'SP_Plattform' where auswertungnr = @p0", nr)
+        Waehlen(nr)
+        Kriterium(1, "Plattform", "=", text & " Beta")
+        rs.cbvalue1.SelectedIndex = rs.cbvalue1.FindStringExact(text & " Beta")
+        Assert.Equal({beta}, Tabelle().Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))))
+        F1_Auswahl(beta)
+        Assert.Equal({beta}, Tabelle().Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))))
+
+        Eingabe = "F1 Satz"
+        Mit_Dialogen(1, Sub() rs.btnSave.PerformClick())
+        rs.Close()
+        Waehlen(nr)
+        rs.ComboboxMAParameter.SelectedIndex = rs.ComboboxMAParameter.FindStringExact("F1 Satz")
+        F1_Auswahl(alpha)
+        Assert.Equal({alpha}, Tabelle().Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))))
+    End Sub
+
     <Fact>
     Public Sub A_saved_parameter_set_restores_its_rows_and_the_report_view_shows_titles_and_rows()
         Dim text = "S" & Guid.NewGuid.ToString("N").Substring(0, 8)
