@@ -28,7 +28,10 @@ Public Class SecurityTests
         Mit_Dialogen(1, Sub() frm.ObjektListerToolStripMenuItem.PerformClick())
         Assert.True(erste > 20)
         Assert.Equal(erste, anzahl())
-        Assert.True(IO.File.Exists(IO.Path.Combine(IO.Path.GetTempPath(), "frmMain.png")))
+        Using bild As New Bitmap(IO.Path.Combine(IO.Path.GetTempPath(), "frmMain.png"))
+            Assert.Equal(frm.Size, bild.Size)
+            Assert.True(Enumerable.Range(0, bild.Width).Select(Function(x) bild.GetPixel(x, bild.Height \ 2)).Distinct().Count() > 1)
+        End Using
 
         Sql("insert into securityrestriction select @p0, securityobjectnr from securityobject where securityform = 'frmMain' and securityobjectitem = 'ÜberToolStripMenuItem'", nr)
         Mit_Dialogen(nr, Sub() frm.NeuAnmeldenToolStripMenuItem.PerformClick())

@@ -89,7 +89,15 @@ Namespace Utils
         ''' </summary>
         Public Function Print_Screen(ByVal frm As Form) As String
             Dim bild As New Bitmap(frm.Width, frm.Height)
-            frm.DrawToBitmap(bild, New Rectangle(0, 0, bild.Width, bild.Height))
+            ' The form's pixels as the screen shows them (an MDI child stands in its parent's area);
+            ' what lies beyond the screen stays blank.
+            Dim ecke As Point = If(frm.Parent Is Nothing, frm.Location, frm.Parent.PointToScreen(frm.Location))
+            Dim sichtbar As Rectangle = Rectangle.Intersect(New Rectangle(ecke, bild.Size), SystemInformation.VirtualScreen)
+            If Not sichtbar.IsEmpty Then
+                Using g As Graphics = Graphics.FromImage(bild)
+                    g.CopyFromScreen(sichtbar.Location, sichtbar.Location - New Size(ecke), sichtbar.Size)
+                End Using
+            End If
             Dim datei As String = IO.Path.Combine(IO.Path.GetTempPath(), frm.Name & ".png")
             bild.Save(datei, Imaging.ImageFormat.Png)
             If Printing.PrinterSettings.InstalledPrinters.Count > 0 Then
