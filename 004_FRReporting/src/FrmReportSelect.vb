@@ -249,8 +249,10 @@ Public Class FrmReportSelect
         End If
         WhereModified = False
         PictureBox1.Visible = False
-        cblist.Clear()
         nr = Me.ParamNr(sender.name)
+        For l1 As Integer = cblist.Count To 1 Step -1
+            If cblist(l1).ComboboxName = "cbvalue" & nr Then cblist.Remove(l1)
+        Next
         'Parameter auswerten und söhne checken
         opcbname = "cbop" & nr
         'bei Parameter Wechsel cbparam auswerten und Operator cb richten

@@ -22,5 +22,8 @@ Public Class frmDataSelect
       ' clicked row.
       Me.C1Daten.Bookmark = Me.C1Daten.RowContaining(e.Y)
    End Sub
+   Private Sub TSBtnQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSBtnQuit.Click
+      Me.Close()
+   End Sub
 
 End Class

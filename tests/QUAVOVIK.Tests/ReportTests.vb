@@ -97,6 +97,8 @@ Public Class ReportTests
         Dim text = "F" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Dim alpha = Neuer_Datensatz("plattform", text & " Alpha")
         Dim beta = Neuer_Datensatz("plattform", text & " Beta")
+        Dim gamma = Neuer_Datensatz("plattform", text & " Gamma")
+        Dim keys = Function() Tabelle().Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).OrderBy(Function(k) k)
         Dim nr = Neuer_Report("select plattformnr, bezeichnung from plattform", "SQL", {"Plattform", "INTEGER;VARCHAR", "plattformnr;bezeichnung"})
         Programm.Sql("update auswertungparameter set feldbezug = 'SP_Plattform' where auswertungnr = @p0", nr)
         Waehlen(nr)
@@ -105,14 +107,20 @@ Public Class ReportTests
         Assert.Equal({beta}, Tabelle().Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))))
         F1_Auswahl(beta)
         Assert.Equal({beta}, Tabelle().Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))))
+        ' Choosing row 2's parameter keeps an F1 pick in row 1 mapped to its record.
+        Kriterium(2, "Plattform", "=", text & " Gamma")
+        rs.cbandor1.Text = "oder"
+        rs.cbvalue2.SelectedIndex = rs.cbvalue2.FindStringExact(text & " Gamma")
+        F1_Auswahl(alpha)
+        Assert.Equal({alpha, gamma}, keys())
 
         Eingabe = "F1 Satz"
         Mit_Dialogen(1, Sub() rs.btnSave.PerformClick())
         rs.Close()
         Waehlen(nr)
         rs.ComboboxMAParameter.SelectedIndex = rs.ComboboxMAParameter.FindStringExact("F1 Satz")
-        F1_Auswahl(alpha)
-        Assert.Equal({alpha}, Tabelle().Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))))
+        F1_Auswahl(beta)
+        Assert.Equal({beta, gamma}, keys())
     End Sub
 
     <Fact>
