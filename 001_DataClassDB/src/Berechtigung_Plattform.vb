@@ -131,14 +131,14 @@ Public Class Berechtigung_Plattform
 		Me.iMutierer = Globals.Mitarbeiternr
 		cpMainConnectionProvider = Globals.conn
 
-		' An insert error is only shown in a message box; the method still sets Neuer_Datensatz
-		' and returns the key field.
+		' An insert error is shown, then passed on to the caller.
 		Try
 			Globals.conn.OpenConnection()
 			Me.Insert()
 			Globals.conn.CloseConnection(True)
 		Catch ex As Exception
 			MsgBox(ex.Message)
+			Throw
 		End Try
 
 		Neuer_Datensatz = True

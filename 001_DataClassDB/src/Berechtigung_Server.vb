@@ -136,14 +136,14 @@ Public Class Berechtigung_Server
         Me.iMutierer = Globals.Mitarbeiternr
         cpMainConnectionProvider = Globals.conn
 
-        ' Insert errors end in a message box only; Neuer_Datensatz is still set to True and the
-        ' key field is still returned.
+        ' An insert error is shown, then passed on to the caller.
         Try
             Globals.conn.OpenConnection()
             Me.Insert()
             Globals.conn.CloseConnection(True)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
 
         Neuer_Datensatz = True

@@ -189,8 +189,7 @@ Public Class FunktionStelle_Berechtigung
         End With
 
         cpMainConnectionProvider = conn
-        ' A failed insert shows a message box instead of throwing. Neuer_Datensatz is still set to
-        ' True afterwards.
+        ' An insert error is shown, then passed on to the caller.
         Try
 
             conn.OpenConnection()
@@ -199,6 +198,7 @@ Public Class FunktionStelle_Berechtigung
             conn.CloseConnection(True)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
         Neuer_Datensatz = True
         ' No number is drawn from the key table here. The returned value is whatever

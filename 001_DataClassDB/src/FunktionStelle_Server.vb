@@ -204,9 +204,9 @@ Public Class FunktionStelle_Server
             Me.Insert()
             conn.CloseConnection(True)
         Catch ex As Exception
-            ' The insert error is only shown, not rethrown. The method still marks the record as
-            ' new and returns the key field.
+            ' An insert error is shown, then passed on to the caller.
             MsgBox(ex.Message)
+            Throw
         End Try
 
         Neuer_Datensatz = True

@@ -194,6 +194,7 @@ Public Class Personal
       da.Fill(daten)
       Return daten
     Catch ex As Exception
+      Throw
     Finally
       d.Close()
     End Try

@@ -133,6 +133,7 @@ Public Class Personal_Berechtigung
       conn.CloseConnection(True)
     Catch ex As Exception
       MsgBox(ex.Message)
+      Throw
     End Try
 
     Neuer_Datensatz = True

@@ -205,9 +205,9 @@ Public Class Personal_FunktionStelle
                 .Insert()
                 conn.CloseConnection(True)
             Catch ex As Exception
-                ' Insert errors are only shown, not rethrown. Callers still see
-                ' Neuer_Datensatz True and get whatever value the key field holds.
+                ' An insert error is shown, then passed on to the caller.
                 MsgBox(ex.Message)
+                Throw
             End Try
 
             Neuer_Datensatz = True

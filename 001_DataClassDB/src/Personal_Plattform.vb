@@ -201,9 +201,9 @@ Public Class Personal_Plattform
                 .Insert()
                 conn.CloseConnection(True)
             Catch ex As Exception
-                ' The error is only shown. Execution continues, and Neuer_Datensatz becomes
-                ' True even though the insert failed.
+                ' An insert error is shown, then passed on to the caller.
                 MsgBox(ex.Message)
+                Throw
             End Try
 
             Neuer_Datensatz = True

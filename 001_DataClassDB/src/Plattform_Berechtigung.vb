@@ -149,6 +149,7 @@ Public Class Plattform_Berechtigung
             Call conn.CloseConnection(True)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
         Neuer_Datensatz = True
         Return Me.iPlattform_BerechtigungNr.Value

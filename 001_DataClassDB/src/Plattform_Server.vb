@@ -147,6 +147,7 @@ Public Class Plattform_Server
             Call conn.CloseConnection(True)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
         Neuer_Datensatz = True
         Return Me.iPlattform_ServerNr.Value

@@ -157,13 +157,14 @@ Public Class Verwaltung_Durch_Plattform
 		iMutierer = Mitarbeiternr
 		Me.cpMainConnectionProvider = conn
 
-		' A failed insert is only shown in a message box. The flag and the return below still run.
+		' An insert error is shown, then passed on to the caller.
 		Try
 			conn.OpenConnection()
 			Me.Insert()
 			conn.CloseConnection(True)
 		Catch ex As Exception
 				MsgBox(ex.Message)
+				Throw
 		End Try
 		Neuer_Datensatz = True
 		Return iVerwaltung_Durch_PlattformNr.Value

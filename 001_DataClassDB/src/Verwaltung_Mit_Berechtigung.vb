@@ -198,8 +198,7 @@ Public Class Verwaltung_Mit_Berechtigung
             cpMainConnectionProvider = conn
 
 
-            ' A failed insert is only shown in a message box, and Neuer_Datensatz is still set to
-            ' True.
+            ' An insert error is shown, then passed on to the caller.
             Try
 
                 conn.OpenConnection()
@@ -209,6 +208,7 @@ Public Class Verwaltung_Mit_Berechtigung
 
             Catch ex As Exception
                 MsgBox(ex.Message)
+                Throw
 
             End Try
 

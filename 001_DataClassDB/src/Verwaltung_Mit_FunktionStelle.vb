@@ -200,8 +200,7 @@ Public Class Verwaltung_Mit_FunktionStelle
             cpMainConnectionProvider = conn
 
 
-            ' Insert errors are caught and shown in a message box only. Neuer_Datensatz is set to
-            ' True either way.
+            ' An insert error is shown, then passed on to the caller.
             Try
 
                 conn.OpenConnection()
@@ -211,6 +210,7 @@ Public Class Verwaltung_Mit_FunktionStelle
 
             Catch ex As Exception
                 MsgBox(ex.Message)
+                Throw
 
             End Try
 

@@ -198,7 +198,7 @@ Public Class Verwaltung_Mit_Plattform
             cpMainConnectionProvider = conn
 
 
-            ' Any insert failure only shows a message box. The flag below is still set to True.
+            ' An insert error is shown, then passed on to the caller.
             Try
 
                 conn.OpenConnection()
@@ -208,6 +208,7 @@ Public Class Verwaltung_Mit_Plattform
 
             Catch ex As Exception
                 MsgBox(ex.Message)
+                Throw
 
             End Try
 

@@ -166,6 +166,7 @@ Public Class Verwaltung_Mit_Server
             conn.CloseConnection(True)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
 
         Neuer_Datensatz = True

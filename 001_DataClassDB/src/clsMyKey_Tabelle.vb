@@ -42,17 +42,9 @@ Public Class clsMyKey_Tabelle
                 End If
             End If
 
-            Try
-                Try
-                    ' If the connection is already open, Open throws and the empty Catch swallows
-                    ' it, so execution continues either way with an open connection.
-                    get_dbkeyCommand.Connection.Open()
-                Catch ex As Exception
-                    ' do not check why it could not be opened
-                End Try
-            Finally
-
-            End Try
+            ' A connection that is already open (the caller's) is used as it is and left open.
+            Dim bWasOpen As Boolean = get_dbkeyCommand.Connection.State = ConnectionState.Open
+            If Not bWasOpen Then get_dbkeyCommand.Connection.Open()
 
             ' The key is read before the error code is checked; a DBNull key makes the conversion
             ' throw, which lands in the Catch below.
@@ -65,8 +57,8 @@ Public Class clsMyKey_Tabelle
             'this object's attribute
             m_iErrorCode = New SqlInt32(CInt(CType(get_dbkeyCommand.Parameters("@iErrorCode").Value, SqlInt32)))
 
-            'close the connection
-            get_dbkeyCommand.Connection.Close()
+            'close the connection, unless it was open before
+            If Not bWasOpen Then get_dbkeyCommand.Connection.Close()
 
             'check if the ReturnValue from the database is different from 0 (zero means OK)
             'which generally means there was an error

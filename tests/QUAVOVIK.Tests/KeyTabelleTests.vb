@@ -13,6 +13,12 @@ Public Class KeyTabelleTests
 
         Assert.True(plattform > 0)
         Assert.NotEqual(plattform, server)
+
+        ' A connection the caller already opened stays open.
+        conn.OpenConnection()
+        key.get_dbkey("Plattform")
+        Assert.Equal(ConnectionState.Open, conn.scoDBConnection.State)
+        conn.CloseConnection(True)
         key.Dispose()
     End Sub
 
