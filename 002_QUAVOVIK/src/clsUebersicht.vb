@@ -36,7 +36,7 @@ Public Class clsUebersicht
             If XRow2("Aktiv") = True Then
 
                 Load_Treedata(XRow2("Bezeichnung"))
-                If treedata IsNot Nothing Then
+                If treedata.Tables.Count > 0 Then
                     Dim otable As DataTable
                     oDv = treedata.Tables(0).DefaultView
                     otable = oDv.Table
@@ -94,7 +94,7 @@ Public Class clsUebersicht
             ' Columns are built from the first result only. Later calls just append rows, and
             ' ImportRow matches columns by name, so each type's result should have the same
             ' column names.
-            If treedata_for_search.Rows.Count < 1 Then
+            If treedata_for_search.Columns.Count < 1 Then
                 For Each mSpalte As DataColumn In treedata.Tables(0).Columns
                     If mSpalte.ColumnName = "ErweiterteSuche" Then
                         Dim mTextFeld As New DataColumn
@@ -232,7 +232,7 @@ Public Class clsUebersicht
             Dim Text_Search
             Text_Search = UCase(xData("Bezeichnung"))
             Dim Text_ErwSearch
-            Text_ErwSearch = UCase(xData("ErweiterteSuche"))
+            If treedata_for_search.Columns.Contains("ErweiterteSuche") Then Text_ErwSearch = UCase(xData("ErweiterteSuche"))
 
             ' The match is a case-insensitive substring test on either column; "ab" matches
             ' "Tab". InStr returns 1 for an empty search string, so an empty search matches

@@ -39,7 +39,7 @@ Public Class clsUebersichtre
             If rw("Aktiv") = True Then
                 Load_Treedata(rw("Bezeichnung"))
 
-                If treedata IsNot Nothing Then
+                If treedata.Tables.Count > 0 Then
                     With treedata.Tables(0)
                         Dim dataView As DataView = treedata.Tables.Item(0).DefaultView
                         Dim datatable As DataTable = dataView.Table
@@ -133,7 +133,7 @@ Public Class clsUebersichtre
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             db_TREE_connection.Close()
             db_TREE_adapter.Dispose()
@@ -146,8 +146,17 @@ Public Class clsUebersichtre
         If Update_Treedata_for_search = False Then
         End If
         ' The search table is rebuilt from the nodes currently in the tree, not from the database.
+        ' The nodes do not hold the extended search text, so each row takes it over from the old
+        ' row of the same id and text.
+        Dim erweitert As New Dictionary(Of String, Object)
+        For Each row As DataRow In treedata_for_search.Rows
+            erweitert(row(0).ToString & vbTab & row(2).ToString) = row("ErweiterteSuche")
+        Next
         treedata_for_search.Rows.Clear()
         GetAllNodes(treestruktur)
+        For Each row As DataRow In treedata_for_search.Rows
+            If erweitert.ContainsKey(row(0).ToString & vbTab & row(2).ToString) Then row("ErweiterteSuche") = erweitert(row(0).ToString & vbTab & row(2).ToString)
+        Next
         Update_Treedata_for_search = False
 
     End Function

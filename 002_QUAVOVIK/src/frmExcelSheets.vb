@@ -47,6 +47,7 @@ Public Class frmExcelSheets
     Private Sub BtnOK_Click(sender As Object, e As EventArgs) Handles BtnOK.Click
         ' OLE DB addresses a worksheet as its name in brackets with a trailing $, e.g. Daten
         ' becomes [Daten$].
+        If lstSheets.SelectedItem Is Nothing Then Exit Sub
         ExcelSheet = "[" & lstSheets.SelectedItem & "$]"
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()

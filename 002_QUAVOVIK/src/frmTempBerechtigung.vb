@@ -37,7 +37,7 @@ Public Class frmTempBerechtigung
         SaveFileDialog1.AddExtension = True
         SaveFileDialog1.DefaultExt.Insert(0, "*.xlsx")
         SaveFileDialog1.Filter = "Excel-Dateien|*.xlsx"
-        SaveFileDialog1.ShowDialog()
+        If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         If SaveFileDialog1.FileName = "" Then Exit Sub
 
 

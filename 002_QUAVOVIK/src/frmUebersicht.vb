@@ -336,7 +336,7 @@ Public Class frmUebersicht
             Dim targetNode = CType(sender, TreeView)
             targetPoint = CType(sender, TreeView).PointToClient(New Point(e.X, e.Y))
             selectedNode = targetNode.GetNodeAt(targetPoint)
-            Me.AllgMainObjekte1.Update_Beziehung(selectedNode.Tag, Uebersicht.TreeView_GetRootNode(Me.TreeStruktur, selectedNode), c1hierarchy)
+            If selectedNode IsNot Nothing Then Me.AllgMainObjekte1.Update_Beziehung(selectedNode.Tag, Uebersicht.TreeView_GetRootNode(Me.TreeStruktur, selectedNode), c1hierarchy)
 
         End If
         If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) = True Then
@@ -459,6 +459,7 @@ Public Class frmUebersicht
     ''' which is the format name the drop handlers test for.
     ''' </summary>
     Private Sub TreeStruktur_ItemDrag(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles TreeStruktur.ItemDrag
+        evh.Datacolleation.Clear()
         Me.DoDragDrop(e.Item, DragDropEffects.Move)
     End Sub
 
@@ -604,8 +605,8 @@ Public Class frmUebersicht
         Dim OuterIteration As Integer
         Dim InnerIteration As Integer
         ' Read before Delete_Childs, which moves SelectedNode onto each child it deletes.
-        OuterIteration = CInt(TreeStruktur.SelectedNode.Tag)
-        InnerIteration = CInt(TreeStruktur.SelectedNode.Parent.Tag)
+        OuterIteration = CInt(TreeStruktur.SelectedNode?.Tag)
+        InnerIteration = CInt(TreeStruktur.SelectedNode?.Parent?.Tag)
         Me.Delete_Childs(keyvalue)
         Try
             ' If the deleted object was selected, its parent is selected and expanded. Otherwise
@@ -632,15 +633,15 @@ Public Class frmUebersicht
     End Sub
     ''' <summary>
     ''' Deletes every descendant of keyvalue from the database, but not the node itself. It uses the
-    ''' table of the root of the selection at entry.
+    ''' table of the root of the node of keyvalue.
     ''' </summary>
     Private Sub Delete_Childs(ByVal keyvalue As Integer)
 
         Try
-            Dim strDatabaseTitel As String = Uebersicht.Get_DBObjektname(Uebersicht.TreeView_GetRootNode(Me.TreeStruktur, TreeStruktur.SelectedNode))
             Dim SelectedNode As New TreeNode
             SelectedNode = Uebersicht.FindNode(Me.TreeStruktur.Nodes, keyvalue, "")
             If SelectedNode IsNot Nothing Then
+                Dim strDatabaseTitel As String = Uebersicht.Get_DBObjektname(Uebersicht.TreeView_GetRootNode(Me.TreeStruktur, SelectedNode))
                 ncol.Clear()
                 ' ncol is filled in pre-order, so each node is deleted before its own children.
                 Me.Get_Sub_Nodes(SelectedNode.Nodes)
@@ -720,16 +721,16 @@ Public Class frmUebersicht
         Next
     End Function
     ''' <summary>
-    ''' Returns ncol.Count after the walk, including whatever ncol already held. Below the top level
-    ''' Get_Checked_Nodes is used, which also adds subtrees. ctxMenuTree_Opening clears ncol first
-    ''' and only tests for more than one.
+    ''' Returns ncol.Count after the walk, including whatever ncol already held. Only checked nodes
+    ''' count, not their subtrees. ctxMenuTree_Opening clears ncol first and only tests for more
+    ''' than one.
     ''' </summary>
     Public Function Get_Checked_Nodes_Count(ByVal Nodes As TreeNodeCollection) As Integer
         For Each nTreenode As TreeNode In Nodes
             If nTreenode.Checked = True Then
                 ncol.Add(nTreenode.Tag)
             End If
-            Me.Get_Checked_Nodes(nTreenode.Nodes)
+            Me.Get_Checked_Nodes_Count(nTreenode.Nodes)
 
 
         Next
@@ -747,6 +748,7 @@ Public Class frmUebersicht
 
     Private Sub ctxMenuTree_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ctxMenuTree.Opening
         ' Hierüber wird festgelegt, welche Element im Kontextmenü aktiviert werden  . 
+        If TreeStruktur.SelectedNode Is Nothing Then e.Cancel = True : Exit Sub
         If TreeStruktur.SelectedNode.Tag < 0 Then
             NeuesElementToolStripMenuItem.Enabled = True
             ElementLöschenToolStripMenuItem.Enabled = False

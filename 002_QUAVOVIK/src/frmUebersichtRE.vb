@@ -435,19 +435,24 @@ Public Class frmUebersichtRE
         Dim icoHandle As IntPtr
         instopmode = False
         If MoveCopy = 2 Then
-            ' While a move/copy is pending, the cursor is rebuilt from the CopyCursor or
-            ' MoveCursor resource on every mouse move. Otherwise it falls back to the default.
-            B = New Bitmap(CType(My.Resources.ResourceManager.GetObject("CopyCursor"), Image))
-            icoHandle = B.GetHicon
-            ico = System.Drawing.Icon.FromHandle(icoHandle)
-            customCursor = New Cursor(ico.Handle)
+            ' While a move/copy is pending, the cursor is built from the CopyCursor or MoveCursor
+            ' resource once for each mode, not on every mouse move. Otherwise it falls back to the
+            ' default.
+            If customCursor Is Nothing OrElse customCursor.Tag <> 2 Then
+                B = New Bitmap(CType(My.Resources.ResourceManager.GetObject("CopyCursor"), Image))
+                icoHandle = B.GetHicon
+                ico = System.Drawing.Icon.FromHandle(icoHandle)
+                customCursor = New Cursor(ico.Handle) With {.Tag = 2}
+            End If
             Me.Cursor = customCursor
         Else
             If MoveCopy = 1 Then
-                B = New Bitmap(CType(My.Resources.ResourceManager.GetObject("MoveCursor"), Image))
-                icoHandle = B.GetHicon
-                ico = System.Drawing.Icon.FromHandle(icoHandle)
-                customCursor = New Cursor(ico.Handle)
+                If customCursor Is Nothing OrElse customCursor.Tag <> 1 Then
+                    B = New Bitmap(CType(My.Resources.ResourceManager.GetObject("MoveCursor"), Image))
+                    icoHandle = B.GetHicon
+                    ico = System.Drawing.Icon.FromHandle(icoHandle)
+                    customCursor = New Cursor(ico.Handle) With {.Tag = 1}
+                End If
                 Me.Cursor = customCursor
             Else
                 If Me.Cursor <> Cursors.Default Then Me.Cursor = Cursors.Default

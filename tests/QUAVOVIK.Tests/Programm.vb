@@ -13,7 +13,7 @@ Module Programm
     ''' </summary>
     Public ReadOnly Meldungen As New List(Of String)
     ''' <summary>
-    ''' The answer to a MsgBox, and the file a file dialog chooses.
+    ''' The answer to a MsgBox; Cancel also cancels a file dialog, which else takes its FileName.
     ''' </summary>
     Public Antwort As DialogResult = DialogResult.Yes
     ''' <summary>
@@ -64,10 +64,14 @@ Module Programm
                         Meldungen.Add(CType(f, frmMsgBox).txtmsg.Text)
                         f.DialogResult = DialogResult.OK
                     ElseIf f.Modal AndAlso f.GetType() Is GetType(Form) Then
-                        Texte(f).First().Text = Eingabe
+                        Texte(Of TextBox)(f).First().Text = Eingabe
                         f.DialogResult = DialogResult.OK
                     ElseIf f.Modal AndAlso f.GetType.Assembly IsNot GetType(Form).Assembly AndAlso Bearbeiten IsNot Nothing Then
                         Bearbeiten(f)
+                    ElseIf f.Modal AndAlso f.GetType.Name = "DialogForm" Then
+                        ' A file dialog gives OK only through its own Save or Open button.
+                        Dim knopf = If(Antwort = DialogResult.Cancel, "Cancel", If(f.Text = "Open", "Open", "Save"))
+                        Texte(Of Button)(f).First(Function(b) b.Text = knopf).PerformClick()
                     ElseIf f.Modal AndAlso f.GetType.Assembly Is GetType(Form).Assembly Then
                         Meldungen.Add(f.GetType.Name & ": " & f.Text)
                         f.DialogResult = If(f.GetType.Name = "MessageBoxForm", Antwort, DialogResult.OK)
@@ -86,8 +90,8 @@ Module Programm
         End Try
     End Sub
 
-    Private Function Texte(ByVal ctl As Control) As IEnumerable(Of TextBox)
-        Return ctl.Controls.OfType(Of TextBox).Concat(ctl.Controls.Cast(Of Control).SelectMany(Function(c) Texte(c)))
+    Private Function Texte(Of T As Control)(ByVal ctl As Control) As IEnumerable(Of T)
+        Return ctl.Controls.OfType(Of T).Concat(ctl.Controls.Cast(Of Control).SelectMany(Function(c) Texte(Of T)(c)))
     End Function
 
     ''' <summary>

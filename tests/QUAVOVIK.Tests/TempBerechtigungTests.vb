@@ -80,5 +80,12 @@ Public Class TempBerechtigungTests
         Dim zeilen = IO.File.ReadAllLines(datei & ".csv")
         Assert.StartsWith("Nr.;", zeilen(0))
         Assert.Contains(zeilen, Function(z) z.Contains(";" & sichtbar & ";"))
+
+        ' Cancel in the save dialog writes nothing, also where a file was chosen before.
+        IO.File.Delete(datei & ".csv")
+        Antwort = DialogResult.Cancel
+        Mit_Dialogen(1, Sub() tb.ToolStripButton1.PerformClick())
+        Antwort = DialogResult.Yes
+        Assert.False(IO.File.Exists(datei & ".csv"))
     End Sub
 End Class

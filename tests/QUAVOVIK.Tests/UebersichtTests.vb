@@ -23,6 +23,8 @@ Public Class UebersichtTests
         Dim a = Neuer_Datensatz("plattform", "A-Plattform")
         Dim b = Neuer_Datensatz("plattform", "B-Plattform", a)
         Dim c = Neuer_Datensatz("plattform", "C-Plattform")
+        Dim beschreibung = "B" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Sql("update plattform set beschreibung = @p0 where plattformnr = @p1", beschreibung, a)
         Oeffnen()
         Assert.Equal(a.ToString, Finde(re.TreeStruktur.Nodes, b).Parent.Tag.ToString)
         Assert.Equal("Plattform", Finde(re.TreeStruktur.Nodes, a).Parent.Text)
@@ -34,6 +36,10 @@ Public Class UebersichtTests
 
         Assert.Equal(c, CInt(Sql("select parentid from plattform where plattformnr = @p0", b)))
         Assert.Equal(c.ToString, Finde(re.TreeStruktur.Nodes, b).Parent.Tag.ToString)
+        ' After the move the search still finds a record by its description.
+        re.ToolStriptxtSuche.Text = beschreibung
+        Ereignis(re.ToolStriptxtSuche.TextBox, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.Equal(a.ToString, re.TreeStruktur.SelectedNode.Tag.ToString)
     End Sub
 
     <Fact>

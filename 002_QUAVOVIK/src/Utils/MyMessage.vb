@@ -36,6 +36,7 @@ Public Class MyMessage
 
     Public Function show_standardmessage(i As Integer, typ As MsgBoxStyle) As Integer
         Dim erg As MsgBoxResult = ShowMyDialog(Get_Meldungstext(i), typ, MsgBoxStyle.OkOnly)
+        Return erg
     End Function
 
     Public Function Show_MessageYesNo(i As Integer) As MsgBoxResult
