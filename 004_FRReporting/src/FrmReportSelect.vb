@@ -257,6 +257,8 @@ Public Class FrmReportSelect
         opcbname = "cbop" & nr
         'bei Parameter Wechsel cbparam auswerten und Operator cb richten
         dr = Findrow(sender.text)
+        ' Cleared items (Parameter zurücksetzen) leave no parameter to set up.
+        If dr Is Nothing Then Exit Sub
 
         CtrlList.Clear()
         GetControl(Me, "cbop" & nr, CtrlList)
@@ -971,6 +973,8 @@ Public Class FrmReportSelect
         If e.KeyCode Then
             Select Case e.KeyCode
                 Case Keys.F1
+                    ' A parameter without a value list has nothing to pick from.
+                    If cbvalue1.DataSource Is Nothing Then Exit Select
                     Dim orgdt As New DataTable
                     orgdt = cbvalue1.DataSource
                     Dim dt As New DataTable

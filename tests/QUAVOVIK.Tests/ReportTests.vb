@@ -55,6 +55,8 @@ Public Class ReportTests
         For Each bericht In {({"select plattformnr, bezeichnung from plattform", "SQL"}), ({"select id, bezeichnung from objekte", "VIEW"}), ({"rpt_test_plattform", "SP"})}
             Waehlen(Neuer_Report(bericht(0), bericht(1), {"Name", "VARCHAR", "bezeichnung"}))
             Kriterium(1, "Name", "=", text)
+            ' F1 on a criterion without a value list opens nothing.
+            Ereignis(rs.cbvalue1, "OnKeyDown", New KeyEventArgs(Keys.F1))
             Dim t = Tabelle()
             Assert.Equal({treffer}, t.Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))))
         Next

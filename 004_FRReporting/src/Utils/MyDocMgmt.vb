@@ -125,7 +125,8 @@ Public Class MyDocMgmt
 
         Catch ex As Exception
             Return False
-
+        Finally
+            cnAdo.Close()
         End Try
 
 
@@ -235,7 +236,7 @@ Public Class MyDocMgmt
                     '--------------------  kein Pfad (Documentnames als GUID)
                     fname = fname + MyRow(6)
 
-                    Dim fstream As New FileStream(fname, FileMode.OpenOrCreate, FileAccess.Write)
+                    Dim fstream As New FileStream(fname, FileMode.Create, FileAccess.Write)
                     fstream.Write(bData, 0, bDataCount)
                     fstream.Close()
                     fstream = Nothing
@@ -356,7 +357,7 @@ Public Class MyDocMgmt
 
         Catch ex As Exception
             MsgBox(ex.Message)
-            Return False
+            Return ""
 
         End Try
         fstream = Nothing

@@ -143,7 +143,7 @@ Namespace Utils
             For i As Integer = 1 To m_controls.Count
                 Dim ctlMember As Control = m_controls.Item(i)
                 If UCase(ctlMember.Name) = UCase(ctlname) Then
-                    MsgBox("found")
+                    Return True
                 End If
             Next
 
