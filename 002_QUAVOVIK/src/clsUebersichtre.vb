@@ -155,7 +155,8 @@ Public Class clsUebersichtre
         treedata_for_search.Rows.Clear()
         GetAllNodes(treestruktur)
         For Each row As DataRow In treedata_for_search.Rows
-            If erweitert.ContainsKey(row(0).ToString & vbTab & row(2).ToString) Then row("ErweiterteSuche") = erweitert(row(0).ToString & vbTab & row(2).ToString)
+            Dim schluessel As String = row(0).ToString & vbTab & row(2).ToString
+            If erweitert.ContainsKey(schluessel) Then row("ErweiterteSuche") = erweitert(schluessel)
         Next
         Update_Treedata_for_search = False
 

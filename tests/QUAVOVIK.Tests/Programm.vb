@@ -64,14 +64,14 @@ Module Programm
                         Meldungen.Add(CType(f, frmMsgBox).txtmsg.Text)
                         f.DialogResult = DialogResult.OK
                     ElseIf f.Modal AndAlso f.GetType() Is GetType(Form) Then
-                        Texte(Of TextBox)(f).First().Text = Eingabe
+                        Steuerelemente(Of TextBox)(f).First().Text = Eingabe
                         f.DialogResult = DialogResult.OK
                     ElseIf f.Modal AndAlso f.GetType.Assembly IsNot GetType(Form).Assembly AndAlso Bearbeiten IsNot Nothing Then
                         Bearbeiten(f)
                     ElseIf f.Modal AndAlso f.GetType.Name = "DialogForm" Then
                         ' A file dialog gives OK only through its own Save or Open button.
                         Dim knopf = If(Antwort = DialogResult.Cancel, "Cancel", If(f.Text = "Open", "Open", "Save"))
-                        Texte(Of Button)(f).First(Function(b) b.Text = knopf).PerformClick()
+                        Steuerelemente(Of Button)(f).First(Function(b) b.Text = knopf).PerformClick()
                     ElseIf f.Modal AndAlso f.GetType.Assembly Is GetType(Form).Assembly Then
                         Meldungen.Add(f.GetType.Name & ": " & f.Text)
                         f.DialogResult = If(f.GetType.Name = "MessageBoxForm", Antwort, DialogResult.OK)
@@ -90,8 +90,8 @@ Module Programm
         End Try
     End Sub
 
-    Private Function Texte(Of T As Control)(ByVal ctl As Control) As IEnumerable(Of T)
-        Return ctl.Controls.OfType(Of T).Concat(ctl.Controls.Cast(Of Control).SelectMany(Function(c) Texte(Of T)(c)))
+    Private Function Steuerelemente(Of T As Control)(ByVal ctl As Control) As IEnumerable(Of T)
+        Return ctl.Controls.OfType(Of T).Concat(ctl.Controls.Cast(Of Control).SelectMany(Function(c) Steuerelemente(Of T)(c)))
     End Function
 
     ''' <summary>
