@@ -350,8 +350,8 @@ Public Class frmUebersicht
             ' The ids to move are the collection left by DragLeave when more than one node was
             ' collected, otherwise the checked nodes and their subtrees. Only collected ids are
             ' moved, not necessarily the dragged node.
-            If evh.Datacolleation.Count > 0 Then
-                ncol = evh.Datacolleation
+            If evh.Datacollection.Count > 0 Then
+                ncol = evh.Datacollection
             Else
                 ncol.Clear()
 
@@ -382,7 +382,7 @@ Public Class frmUebersicht
             evh.Fire_Struktur_Changed(node.Tag)
             e.Effect = DragDropEffects.None
             ' Cleared so the next drop collects fresh ids instead of reusing this set.
-            evh.Datacolleation.Clear()
+            evh.Datacollection.Clear()
         End If
     End Sub
 
@@ -459,7 +459,7 @@ Public Class frmUebersicht
     ''' which is the format name the drop handlers test for.
     ''' </summary>
     Private Sub TreeStruktur_ItemDrag(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles TreeStruktur.ItemDrag
-        evh.Datacolleation.Clear()
+        evh.Datacollection.Clear()
         Me.DoDragDrop(e.Item, DragDropEffects.Move)
     End Sub
 
@@ -587,7 +587,7 @@ Public Class frmUebersicht
 
     End Sub
 
-    Private Sub evh_Strucktur_Changed(ByVal keyvalue As Integer, ByVal treehandle As Integer) Handles evh.Strucktur_Changed
+    Private Sub evh_Struktur_Changed(ByVal keyvalue As Integer, ByVal treehandle As Integer) Handles evh.Struktur_Changed
         Try
             ' Both branches reselect the node that was selected before. keyvalue itself is used
             ' only when nothing was selected and the exception path runs.
@@ -781,10 +781,10 @@ Public Class frmUebersicht
     Private Sub TreeStruktur_DragLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TreeStruktur.DragLeave
         ncol.Clear()
         Me.Get_Checked_Nodes(TreeStruktur.Nodes)
-        ' Only more than one id is handed on through evh.Datacolleation. A single node is
+        ' Only more than one id is handed on through evh.Datacollection. A single node is
         ' collected again by the drop handler.
         If ncol.Count > 1 Then
-            evh.Datacolleation = ncol
+            evh.Datacollection = ncol
         End If
     End Sub
 

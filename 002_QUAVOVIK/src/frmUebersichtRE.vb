@@ -929,7 +929,7 @@ Public Class frmUebersichtRE
             Delete_Entries()
         End If
     End Sub
-    Public Sub Fireed_node_droped() Handles evh.Node_Droppend
+    Public Sub Fireed_node_droped() Handles evh.Node_Droped
         Dim newparent As Node
         ' Every window receives this event. A move inside one tree, with the same handle on both
         ' sides, needs no further work.

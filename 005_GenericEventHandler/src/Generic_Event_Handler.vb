@@ -7,7 +7,7 @@ Imports System.Collections.ObjectModel
 Public Class Generic_Event_Handler
     Event Berechtigungen_TreeStruktur_Droped()
     Event MainObject_Saved(ByVal Keyvalue As Integer, ByVal parentid As Integer)
-    Event Strucktur_Changed(ByVal keyvalue As Integer, ByVal treehandle As Integer)
+    Event Struktur_Changed(ByVal keyvalue As Integer, ByVal treehandle As Integer)
     Event MainObject_Deleted(ByVal keyvalue As Integer, ByVal keyvalueparent As Integer)
     Event MainObject_Created(ByVal Keyvalue As Integer, Byval Parentid as integer , ByVal parentform As Object)
     Event Export_Vorbereiten_Clicked(ByVal Type As String, ByVal Bezeichnung As String, ByVal Keyvalue As String)
@@ -16,11 +16,11 @@ Public Class Generic_Event_Handler
     Event Object_Delete(ByVal Keyvalue As Integer, ByVal Parentid As Integer, ByVal parentform As Object)
     Event Icon_Changed(ByVal keyvalue As Integer, ByVal Iconid As Integer)
     Event Node_Moved(ByVal onode As Object, ByVal dnode As Object, ByVal treehandle As Object)
-    Event Node_Droppend()
+    Event Node_Droped()
     Event Refresh_Selectednodes()
     Event Update_TreeSearch(ByVal parentform As Object)
     Event Select_to_MoveCopy(ByVal move As Boolean, ByVal grid As Object, ByVal sourcekey As Integer)
-    Public Datacolleation As New Collection
+    Public Datacollection As New Collection
 
     Public Function Fire_Berechtigungen_TreeStruktur_Droped()
         RaiseEvent Berechtigungen_TreeStruktur_Droped()
@@ -34,7 +34,7 @@ Public Class Generic_Event_Handler
     ''' Subscribers receive -1 when the caller gives no key.
     ''' </summary>
     Public Function Fire_Struktur_Changed(Optional ByVal keyvalue As Integer = -1, Optional ByVal treehandle As Integer = 0)
-        RaiseEvent Strucktur_Changed(keyvalue, treehandle)
+        RaiseEvent Struktur_Changed(keyvalue, treehandle)
     End Function
 
     Public Function Fire_MainObjectDeleted(ByVal Keyvalue As Integer, ByVal keyvalueparent As Integer)
@@ -73,7 +73,7 @@ Public Class Generic_Event_Handler
     End Function
 
     Public Function Fire_Node_Droped()
-        RaiseEvent Node_Droppend()
+        RaiseEvent Node_Droped()
     End Function
 
     Public Function Fire_Refresh_SelectedNodes()

@@ -5,11 +5,11 @@ Public Class GenericEventHandlerTests
     Private WithEvents evh As New Generic_Event_Handler
     Private ReadOnly calls As New List(Of String)
 
-    Private Sub First(keyvalue As Integer, treehandle As Integer) Handles evh.Strucktur_Changed
+    Private Sub First(keyvalue As Integer, treehandle As Integer) Handles evh.Struktur_Changed
         calls.Add("first " & keyvalue)
     End Sub
 
-    Private Sub Second(keyvalue As Integer, treehandle As Integer) Handles evh.Strucktur_Changed
+    Private Sub Second(keyvalue As Integer, treehandle As Integer) Handles evh.Struktur_Changed
         calls.Add("second " & keyvalue)
     End Sub
 
