@@ -1,4 +1,4 @@
-Public Class cbe
+Public Class ComboboxEntry
     Private m_keyvalue As String
     Private m_name As String
     Private m_comboboxname As String

@@ -291,14 +291,14 @@ Public Class FrmReportSelect
                     cb.AutoCompleteMode = AutoCompleteMode.SuggestAppend
                     For Each rw As DataRow In f_dt.Rows
                         cb.AutoCompleteCustomSource.Add(rw("Keyvalue").ToString & " " & rw("Bezeichnung").ToString)
-                        cblist.Add(New cbe(cb.Name, rw("Keyvalue").ToString, rw("Keyvalue").ToString & " " & rw("Bezeichnung").ToString))
+                        cblist.Add(New ComboboxEntry(cb.Name, rw("Keyvalue").ToString, rw("Keyvalue").ToString & " " & rw("Bezeichnung").ToString))
                         cb.AutoCompleteCustomSource.Add(rw("keyvalue").ToString)
-                        cblist.Add(New cbe(cb.Name, rw("Keyvalue").ToString, rw("Keyvalue").ToString))
+                        cblist.Add(New ComboboxEntry(cb.Name, rw("Keyvalue").ToString, rw("Keyvalue").ToString))
                         cb.AutoCompleteCustomSource.Add(rw("Searchvalue1").ToString)
-                        cblist.Add(New cbe(cb.Name, rw("Keyvalue").ToString, rw("Searchvalue1").ToString))
+                        cblist.Add(New ComboboxEntry(cb.Name, rw("Keyvalue").ToString, rw("Searchvalue1").ToString))
 
                         cb.AutoCompleteCustomSource.Add(rw("Keyvalue").ToString & " " & rw("Searchvalue1").ToString)
-                        cblist.Add(New cbe(cb.Name, rw("Keyvalue").ToString, rw("Keyvalue").ToString & " " & rw("Searchvalue1").ToString))
+                        cblist.Add(New ComboboxEntry(cb.Name, rw("Keyvalue").ToString, rw("Keyvalue").ToString & " " & rw("Searchvalue1").ToString))
 
                     Next
                 Next
@@ -996,7 +996,7 @@ Public Class FrmReportSelect
         Dim cbvalue As ComboBox
         Dim paramcontrol As ComboBox
         Dim valuecontrol As ComboBox
-        Dim curblcombo As cbe
+        Dim curblcombo As ComboboxEntry
         Dim l1 As Integer
         Try
             srcstring = ParamNr(sender.name)

@@ -2,18 +2,18 @@ Public Class frmAuswertung
     Dim Auswertungsdaten As DataSet
     Dim Auswertungsname As String
 
-    Public Sub New(ByVal Auswertungname As String, ByRef Auswerungsdaten As DataSet)
+    Public Sub New(ByVal Auswertungname As String, ByRef Auswertungsdaten As DataSet)
         InitializeComponent()
         Me.Text += ": " & Auswertungname
-        Me.Auswertungsdaten = Auswerungsdaten
+        Me.Auswertungsdaten = Auswertungsdaten
         Me.Auswertungsname = Auswertungname
     End Sub
 
     ''' <summary>
     ''' As above, with the folder where the Excel button writes its file.
     ''' </summary>
-    Public Sub New(ByVal Auswertungname As String, ByRef Auswerungsdaten As DataSet, ByVal TempFilePath As String)
-        Me.New(Auswertungname, Auswerungsdaten)
+    Public Sub New(ByVal Auswertungname As String, ByRef Auswertungsdaten As DataSet, ByVal TempFilePath As String)
+        Me.New(Auswertungname, Auswertungsdaten)
         Globals.TmpFilepath = TempFilePath
     End Sub
 
@@ -88,7 +88,7 @@ Public Class frmAuswertung
         Dim oSheet As New Object
         Dim dtColumn As DataColumn
         Dim dtRow As DataRow
-        Dim foo As String
+        Dim zellentext As String
 
         Try
             System.Windows.Forms.Application.DoEvents()
@@ -121,11 +121,11 @@ Public Class frmAuswertung
                         ' Row 1 holds the headers, so data row n goes to Excel row n + 1.
                         oExcel.Cells(rowcounter + 1, colcounter) = dtRow(dtColumn.ColumnName)
                     Catch ex As Exception
-                        foo = dtRow(dtColumn.ColumnName)
+                        zellentext = dtRow(dtColumn.ColumnName)
                         '// Hilfsweise voranstellen von ' in Excel, weil dann als Text exportiert
-                        foo = "'" & foo
+                        zellentext = "'" & zellentext
                         Try
-                            oExcel.Cells(rowcounter + 1, colcounter) = foo
+                            oExcel.Cells(rowcounter + 1, colcounter) = zellentext
                         Catch ex5 As Exception
                             ' The placeholder text stands in for a value Excel rejected even as
                             ' text.
