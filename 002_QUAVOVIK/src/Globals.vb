@@ -22,7 +22,7 @@ Public Module Globals
     Public treedata_for_search As New DataTable
     Public Update_Treedata_for_search As Boolean = False
     Public TempTreeControl As AdvTree
-    Public TempTreeControl1 As AdvTree
+    Public TempTreeTargetControl As AdvTree
     Public TempTreeOldParentNode As Node
     Public TempTreeNewParentNode As Node
     Public TempTreeCurrentNode As Node

@@ -426,7 +426,7 @@ Public Class clsUebersichtre
         Next
     End Function
 
-    Private Sub evh_Struktur_Changed(keyvalue As Integer, treehanlde As Integer) Handles evh.Struktur_Changed
+    Private Sub evh_Struktur_Changed(keyvalue As Integer, treehandle As Integer) Handles evh.Struktur_Changed
         Try
         Catch
 

@@ -531,7 +531,6 @@ Public Class frmUebersicht
 
     Private Sub evh_MainObject_Created(ByVal Keyvalue As Integer, ByVal Parentid As Integer, ByVal parentform As Object) Handles evh.MainObject_Created
         Try
-            Dim handlezero As System.Nullable(Of IntPtr)
             ' The handle of parentform tells whether this window created the object. If it did,
             ' the new key is selected under Parentid; otherwise the current selection is restored
             ' after the reload.

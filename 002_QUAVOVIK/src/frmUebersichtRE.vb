@@ -284,13 +284,13 @@ Public Class frmUebersichtRE
             ' gets its plain icon again.
             evh.Fire_Icon_Changed(e.OldParentNode.Tag, get_Icon(e.OldParentNode, False))
             evh.Fire_Node_Moved(no, e.NewParentNode, Me.TreeStruktur.Handle)
-            ' Fireed_node_droped reads these shared Temp* values in every open window, so they
+            ' evh_Node_Droped reads these shared Temp* values in every open window, so they
             ' must be set before Fire_Node_Droped.
             TempTreeControl = e.OldParentNode.TreeControl
             TempTreeOldParentNode = e.OldParentNode
             TempTreeNewParentNode = e.NewParentNode
             TempTreeCurrentNode = e.Node
-            TempTreeControl1 = TreeStruktur
+            TempTreeTargetControl = TreeStruktur
             evh.Fire_Node_Droped()
         Next
     End Sub
@@ -929,11 +929,11 @@ Public Class frmUebersichtRE
             Delete_Entries()
         End If
     End Sub
-    Public Sub Fireed_node_droped() Handles evh.Node_Droped
+    Public Sub evh_Node_Droped() Handles evh.Node_Droped
         Dim newparent As Node
         ' Every window receives this event. A move inside one tree, with the same handle on both
         ' sides, needs no further work.
-        If TempTreeControl.Handle = TempTreeControl1.Handle Then
+        If TempTreeControl.Handle = TempTreeTargetControl.Handle Then
             Exit Sub
         End If
         '-- Remove from oldparent 
