@@ -187,18 +187,18 @@ Public Class Berechtigung
 
 
         ' Neue Nr. Holen
-        Dim dbKey As New clsMyKey_Tabelle
-        dbKey.cpMainConnectionProvider = conn
-        Dim Nr As Long
-        Nr = dbKey.get_dbkey("Berechtigung")
-        dbKey.Dispose()
+        Dim KeyTabelle As New clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
+        Dim NeuerKey As Long
+        NeuerKey = KeyTabelle.get_dbkey("Berechtigung")
+        KeyTabelle.Dispose()
 
         ' Datenbankverbindung übernehmen
         Me.cpMainConnectionProvider = conn
 
         '' Daten aufbereiten
         With Me
-            .iBerechtigungNr = Nr
+            .iBerechtigungNr = NeuerKey
             .daErstellt_am = Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr
@@ -210,7 +210,7 @@ Public Class Berechtigung
         '' Datenbankverbindung
         conn.CloseConnection(True)
         Neuer_Datensatz = True
-        Return Nr
+        Return NeuerKey
 
     End Function
 
@@ -315,15 +315,15 @@ Public Class Berechtigung
         ' ========================================================================================================
 
         ' Neue Nr. Holen
-        Dim dbKey As New clsMyKey_Tabelle
-        dbKey.cpMainConnectionProvider = conn
-        Dim Nr As Long
-        Nr = dbKey.get_dbkey("Berechtigung")
-        dbKey.Dispose()
+        Dim KeyTabelle As New clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
+        Dim NeuerKey As Long
+        NeuerKey = KeyTabelle.get_dbkey("Berechtigung")
+        KeyTabelle.Dispose()
 
         '' Daten aufbereiten
         With Me
-            .iBerechtigungNr = Nr
+            .iBerechtigungNr = NeuerKey
             .sBeschreibung = ""
             .sBezeichnung = ""
             .iSequenz = 0
@@ -343,7 +343,7 @@ Public Class Berechtigung
         '' Datenbankverbindung
         conn.CloseConnection(True)
         Neuer_Datensatz = True
-        Return Nr
+        Return NeuerKey
 
     End Function
 

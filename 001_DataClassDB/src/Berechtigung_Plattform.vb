@@ -71,13 +71,13 @@ Public Class Berechtigung_Plattform
 		If Basenr <> 0 Then
 			Get_Data(Basenr)
 		End If
-		Dim w As New clsMyKey_Tabelle
-		w.cpMainConnectionProvider = Globals.conn
+		Dim KeyTabelle As New clsMyKey_Tabelle
+		KeyTabelle.cpMainConnectionProvider = Globals.conn
 		' The next number comes from the key table under this table name.
-		Dim NewNr = w.get_dbkey("Berechtigung_Plattform")
-		w.Dispose()
+		Dim NeuerKey = KeyTabelle.get_dbkey("Berechtigung_Plattform")
+		KeyTabelle.Dispose()
 		cpMainConnectionProvider = Globals.conn
-		Me.iBerechtigung_PlattformNr = CInt(NewNr)
+		Me.iBerechtigung_PlattformNr = CInt(NeuerKey)
 		Me.daErstellt_am = Now
 		Me.daMutiert_am = Now
 		Me.iMutierer = Globals.Mitarbeiternr
@@ -85,7 +85,7 @@ Public Class Berechtigung_Plattform
 		Me.Insert()
 		Globals.conn.CloseConnection(True)
 		Neuer_Datensatz = True
-		Return CInt(NewNr)
+		Return CInt(NeuerKey)
 	End Function
 
 	Public Function Delete_Data(Optional ByVal Basenr As Integer = 0) As Integer

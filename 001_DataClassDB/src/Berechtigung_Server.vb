@@ -76,13 +76,13 @@ Public Class Berechtigung_Server
         If Basenr <> 0 Then
             Get_Data(Basenr)
         End If
-        Dim w As New clsMyKey_Tabelle
-        w.cpMainConnectionProvider = Globals.conn
+        Dim KeyTabelle As New clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = Globals.conn
         ' The new number is drawn from the key table under the name "Berechtigung_Server".
-        Dim NewNr = w.get_dbkey("Berechtigung_Server")
-        w.Dispose()
+        Dim NeuerKey = KeyTabelle.get_dbkey("Berechtigung_Server")
+        KeyTabelle.Dispose()
         cpMainConnectionProvider = Globals.conn
-        Me.iBerechtigung_ServerNr = CInt(NewNr)
+        Me.iBerechtigung_ServerNr = CInt(NeuerKey)
         Me.daErstellt_am = Now
         Me.daMutiert_am = Now
         Me.iMutierer = Globals.Mitarbeiternr
@@ -90,7 +90,7 @@ Public Class Berechtigung_Server
         Me.Insert()
         Globals.conn.CloseConnection(True)
         Neuer_Datensatz = True
-        Return CInt(NewNr)
+        Return CInt(NeuerKey)
     End Function
 
     Public Function Delete_Data(Optional ByVal Basenr As Integer = 0) As Integer

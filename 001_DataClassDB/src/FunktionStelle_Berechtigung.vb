@@ -103,7 +103,7 @@ Public Class FunktionStelle_Berechtigung
     End Function
 
     Function Create_Copy(Optional ByVal Basenr As Integer = 0) As Integer
-        Dim nkey As Long
+        Dim NeuerKey As Long
         'Wenn die Basenummer angegeben ist
         If Not Basenr = 0 Then
             'Basisdaten beziehen daus Datenbank
@@ -111,12 +111,12 @@ Public Class FunktionStelle_Berechtigung
         End If
 
         'neuen Key holen 
-        Dim Key As clsMyKey_Tabelle
-        Key = New clsMyKey_Tabelle
-        Key.cpMainConnectionProvider = conn
+        Dim KeyTabelle As clsMyKey_Tabelle
+        KeyTabelle = New clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
         ' Draws the next number for FunktionStelle_Berechtigung from the key table.
-        nkey = Key.get_dbkey("FunktionStelle_Berechtigung")
-        Key.Dispose()
+        NeuerKey = KeyTabelle.get_dbkey("FunktionStelle_Berechtigung")
+        KeyTabelle.Dispose()
 
         '------------------------------------------------------------------------------------------------------------------
         'Copy after Schema here
@@ -125,7 +125,7 @@ Public Class FunktionStelle_Berechtigung
         'Load new data to Class
         With Me
 
-            .iFunktionstelle_BerechtigungNr = nkey
+            .iFunktionstelle_BerechtigungNr = NeuerKey
             .daErstellt_am = Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr
@@ -135,7 +135,7 @@ Public Class FunktionStelle_Berechtigung
         Me.Insert()
         conn.CloseConnection(True)
         Neuer_Datensatz = True
-        Return nkey
+        Return NeuerKey
     End Function
 
     Public Function Delete_Data(Optional ByVal Basenr As Integer = 0) As Integer

@@ -101,20 +101,20 @@ Public Class FunktionStelle_Server
         End If
 
         'Get_dbkey eines Datensatzes holen, aktuell key holen!
-        Dim ckey As New _DataClass.DB.clsMyKey_Tabelle
+        Dim KeyTabelle As New _DataClass.DB.clsMyKey_Tabelle
         ' The key is held as Long but returned as Integer. A key above 2147483647 throws
         ' OverflowException on return.
-        Dim key As Long
-        With ckey
+        Dim NeuerKey As Long
+        With KeyTabelle
             .cpMainConnectionProvider = conn
-            key = .get_dbkey("FunktionStelle_Server")
+            NeuerKey = .get_dbkey("FunktionStelle_Server")
             .Dispose()
         End With
 
         'Daten einer Kopie mappen
         Me.cpMainConnectionProvider = Globals.conn
         With Me
-            .iFunktionstelle_ServerNr = key
+            .iFunktionstelle_ServerNr = NeuerKey
             ' The creation time is reset so the copy has its own creation time, not the source's.
             .daErstellt_am = Now
             .daMutiert_am = Now
@@ -127,7 +127,7 @@ Public Class FunktionStelle_Server
         conn.CloseConnection(True)
         Neuer_Datensatz = True
 
-        Return key
+        Return NeuerKey
 
     End Function
     ''' <summary>

@@ -106,7 +106,7 @@ Public Class Funktionstelle
     ''' first. Only the key and the stamps change before the insert.
     ''' </summary>
     Function Create_Copy(Optional ByVal Basenr As Integer = 0) As Integer
-        Dim nkey As Long
+        Dim NeuerKey As Long
         'Wenn die Basenummer angegeben ist
         If Not Basenr = 0 Then
             'Basisdaten beziehen daus Datenbank
@@ -114,13 +114,13 @@ Public Class Funktionstelle
         End If
 
         'neuen Key holen 
-        Dim Key As clsMyKey_Tabelle
-        Key = New clsMyKey_Tabelle
-        Key.cpMainConnectionProvider = conn
+        Dim KeyTabelle As clsMyKey_Tabelle
+        KeyTabelle = New clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
         ' This uses the same key-table name as Add_New, so copies and new records draw from one
         ' number sequence.
-        nkey = Key.get_dbkey("Funktionstelle")
-        Key.Dispose()
+        NeuerKey = KeyTabelle.get_dbkey("Funktionstelle")
+        KeyTabelle.Dispose()
 
         '------------------------------------------------------------------------------------------------------------------
         'Copy after Schema here
@@ -129,7 +129,7 @@ Public Class Funktionstelle
         'Load new data to Class
         With Me
 
-            .iFunktionstelleNr = nkey
+            .iFunktionstelleNr = NeuerKey
             .daErstellt_am = Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr
@@ -139,7 +139,7 @@ Public Class Funktionstelle
         Me.Insert()
         conn.CloseConnection(True)
         Neuer_Datensatz = True
-        Return nkey
+        Return NeuerKey
     End Function
 
     Public Function Delete_Data(Optional ByVal Basenr As Integer = 0) As Integer
@@ -181,16 +181,16 @@ Public Class Funktionstelle
     Public Function Add_New() As Integer
 
         'Neuer Key holen
-        Dim nkey As Long
-        Dim Key As clsMyKey_Tabelle
-        Key = New clsMyKey_Tabelle
-        Key.cpMainConnectionProvider = conn
-        nkey = Key.get_dbkey("Funktionstelle")
-        Key.Dispose()
+        Dim NeuerKey As Long
+        Dim KeyTabelle As clsMyKey_Tabelle
+        KeyTabelle = New clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
+        NeuerKey = KeyTabelle.get_dbkey("Funktionstelle")
+        KeyTabelle.Dispose()
         'neuen Datensatz Erzeugen 
         With Me
 
-            .iFunktionstelleNr = nkey
+            .iFunktionstelleNr = NeuerKey
             .sBeschreibung = ""
             .sBezeichnung = ""
             ' A new position starts with empty texts, sequence 1, and active.
@@ -207,7 +207,7 @@ Public Class Funktionstelle
         Me.Insert()
         conn.CloseConnection(True)
         Neuer_Datensatz = True
-        Return nkey
+        Return NeuerKey
     End Function
 
     Public Function Get_Keyvalue() As Integer

@@ -81,14 +81,14 @@ Public Class Personal
       Get_Data(Basenr)
     End If
 
-    Dim mys As New DB.clsMyKey_Tabelle
-    mys.cpMainConnectionProvider = conn
+    Dim KeyTabelle As New DB.clsMyKey_Tabelle
+    KeyTabelle.cpMainConnectionProvider = conn
     ' The new key comes from the key table, not from the database on insert.
-    Dim key As Long = mys.get_dbkey("Personal")
-    mys.Dispose()
+    Dim NeuerKey As Long = KeyTabelle.get_dbkey("Personal")
+    KeyTabelle.Dispose()
 
     cpMainConnectionProvider = conn
-    Me.iPersonalnr = key
+    Me.iPersonalnr = NeuerKey
     Me.daErstellt_am = Now
     Me.daMutiert_am = Now
     Me.iMutierer = Mitarbeiternr
@@ -96,7 +96,7 @@ Public Class Personal
     Me.Insert()
     conn.CloseConnection(True)
     Neuer_Datensatz = True
-    Return key
+    Return NeuerKey
   End Function
   ''' <summary>
   ''' Deactivates the record instead of removing it; an inactive record is left untouched, so its
@@ -130,11 +130,11 @@ Public Class Personal
     Neuer_Datensatz = False
   End Function
   Function Add_New() As Integer
-    Dim mys As New DB.clsMyKey_Tabelle
-    mys.cpMainConnectionProvider = conn
-    Dim key As Long = mys.get_dbkey("Personal")
-    mys.Dispose()
-    Me.iPersonalnr = key
+    Dim KeyTabelle As New DB.clsMyKey_Tabelle
+    KeyTabelle.cpMainConnectionProvider = conn
+    Dim NeuerKey As Long = KeyTabelle.get_dbkey("Personal")
+    KeyTabelle.Dispose()
+    Me.iPersonalnr = NeuerKey
     Me.sBeschreibung = ""
     Me.sBezeichnung = ""
     Me.iSequenz = 1
@@ -147,7 +147,7 @@ Public Class Personal
     Me.Insert()
     conn.CloseConnection(True)
     Neuer_Datensatz = True
-    Return key
+    Return NeuerKey
   End Function
   Function Get_Keyvalue() As Integer
     Return Me.iPersonalnr.Value

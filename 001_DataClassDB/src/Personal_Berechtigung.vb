@@ -68,13 +68,13 @@ Public Class Personal_Berechtigung
       Get_Data(Basenr)
     End If
 
-    Dim mys As New DB.clsMyKey_Tabelle
-    mys.cpMainConnectionProvider = conn
-    Dim key As Long = mys.get_dbkey("Personal_Berechtigung")
-    mys.Dispose()
+    Dim KeyTabelle As New DB.clsMyKey_Tabelle
+    KeyTabelle.cpMainConnectionProvider = conn
+    Dim NeuerKey As Long = KeyTabelle.get_dbkey("Personal_Berechtigung")
+    KeyTabelle.Dispose()
 
     cpMainConnectionProvider = conn
-    Me.iPersonal_BerechtigungNr = key
+    Me.iPersonal_BerechtigungNr = NeuerKey
     Me.daErstellt_am = Now
     Me.daMutiert_am = Now
     Me.iMutierer = Mitarbeiternr
@@ -82,7 +82,7 @@ Public Class Personal_Berechtigung
     Me.Insert()
     conn.CloseConnection(True)
     Neuer_Datensatz = True
-    Return key
+    Return NeuerKey
   End Function
   ''' <summary>
   ''' Deactivates the link instead of removing it; an inactive link is left untouched.

@@ -110,17 +110,17 @@ Public Class Personal_FunktionStelle
         End If
 
         ' neue Nummer holen
-        Dim MyKey As Long
-        Dim dbk As New _DataClass.DB.clsMyKey_Tabelle
-        With dbk
+        Dim NeuerKey As Long
+        Dim KeyTabelle As New _DataClass.DB.clsMyKey_Tabelle
+        With KeyTabelle
             .cpMainConnectionProvider = conn
-            MyKey = .get_dbkey("Personal_Funktionstelle")
+            NeuerKey = .get_dbkey("Personal_Funktionstelle")
             .Dispose()
         End With
 
         cpMainConnectionProvider = conn
         With Me
-            .iPersonal_FunktionStelleNr = MyKey
+            .iPersonal_FunktionStelleNr = NeuerKey
             .daErstellt_am = Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr
@@ -131,7 +131,7 @@ Public Class Personal_FunktionStelle
 
         Neuer_Datensatz = True
 
-        Return MyKey
+        Return NeuerKey
 
     End Function
 

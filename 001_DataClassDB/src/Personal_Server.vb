@@ -107,17 +107,17 @@ Public Class Personal_Server
         End If
 
         ' neue Nummer holen
-        Dim MyKey As Long
-        Dim dbk As New _DataClass.DB.clsMyKey_Tabelle
-        With dbk
+        Dim NeuerKey As Long
+        Dim KeyTabelle As New _DataClass.DB.clsMyKey_Tabelle
+        With KeyTabelle
             .cpMainConnectionProvider = conn
-            MyKey = .get_dbkey("Personal_Server")
+            NeuerKey = .get_dbkey("Personal_Server")
             .Dispose()
         End With
 
         cpMainConnectionProvider = conn
         With Me
-            .iPersonal_ServerNr = MyKey
+            .iPersonal_ServerNr = NeuerKey
             .daErstellt_am = Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr
@@ -128,7 +128,7 @@ Public Class Personal_Server
 
         Neuer_Datensatz = True
 
-        Return MyKey
+        Return NeuerKey
 
     End Function
 

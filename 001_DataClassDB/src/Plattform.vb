@@ -106,21 +106,21 @@ Public Class Plattform
     ''' </summary>
     Function Create_Copy(Optional ByVal Basenr As Integer = 0) As Integer
 
-        Dim Dateigruppe_ID As Long
+        Dim NeuerKey As Long
 
         If Not Basenr = 0 Then
             Me.Get_Data(Basenr)
         End If
 
-        Dim ClsKEY As New _DataClass.DB.clsMyKey_Tabelle
-        ClsKEY.cpMainConnectionProvider = Globals.conn
-        Dateigruppe_ID = ClsKEY.get_dbkey("Plattform")
-        ClsKEY.Dispose()
+        Dim KeyTabelle As New _DataClass.DB.clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = Globals.conn
+        NeuerKey = KeyTabelle.get_dbkey("Plattform")
+        KeyTabelle.Dispose()
 
         Me.cpMainConnectionProvider = Globals.conn
         ' CInt throws an OverflowException when the key from the key table lies outside the
         ' Integer range.
-        Me.iPlattformNr = CInt(Dateigruppe_ID)
+        Me.iPlattformNr = CInt(NeuerKey)
         ' The copy gets new creation and change dates and the current user as editor, so the audit
         ' fields of the source are not carried over.
         Me.daErstellt_am = Now()
@@ -132,7 +132,7 @@ Public Class Plattform
         Globals.conn.CloseConnection(True)
         Me.Neuer_Datensatz = True
 
-        Return CInt(Dateigruppe_ID)
+        Return CInt(NeuerKey)
 
     End Function
 
@@ -184,13 +184,13 @@ Public Class Plattform
     'legt einen neuen datensatz an, liefert den key zurück
     'setzt zusätzliche Felder
     Function Add_New() As Integer
-        Dim Dateigruppe_ID As Long
-        Dim ClsKEY As New _DataClass.DB.clsMyKey_Tabelle
-        ClsKEY.cpMainConnectionProvider = Globals.conn
-        Dateigruppe_ID = ClsKEY.get_dbkey("Plattform")
-        ClsKEY.Dispose()
+        Dim NeuerKey As Long
+        Dim KeyTabelle As New _DataClass.DB.clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = Globals.conn
+        NeuerKey = KeyTabelle.get_dbkey("Plattform")
+        KeyTabelle.Dispose()
 
-        Me.iPlattformNr = CInt(Dateigruppe_ID)
+        Me.iPlattformNr = CInt(NeuerKey)
         Me.sBeschreibung = ""
         Me.sBezeichnung = ""
         Me.iSequenz = 1
@@ -207,7 +207,7 @@ Public Class Plattform
         Me.Neuer_Datensatz = True
 
 
-        Return CInt(Dateigruppe_ID)
+        Return CInt(NeuerKey)
     End Function
 
     Function Get_Keyvalue() As Integer

@@ -79,17 +79,17 @@ Public Class Plattform_Berechtigung
     ''' record first.
     ''' </summary>
     Public Function Create_Copy(Optional Basenr As Integer = 0) As Integer
-        Dim newkeynr As Long
+        Dim NeuerKey As Long
         If Basenr <> 0 Then
             Call Me.Get_Data(Basenr)
         End If
-        Dim selbstkey As New clsMyKey_Tabelle
-        selbstkey.cpMainConnectionProvider = conn
-        newkeynr = selbstkey.get_dbkey("Plattform_Berechtigung")
-        selbstkey.Dispose()
+        Dim KeyTabelle As New clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
+        NeuerKey = KeyTabelle.get_dbkey("Plattform_Berechtigung")
+        KeyTabelle.Dispose()
         Me.cpMainConnectionProvider = conn
         ' CInt throws OverflowException if the issued key is above Int32.MaxValue.
-        Me.iPlattform_BerechtigungNr = New SqlTypes.SqlInt32(CInt(newkeynr))
+        Me.iPlattform_BerechtigungNr = New SqlTypes.SqlInt32(CInt(NeuerKey))
         ' Both dates are reset so the copy does not keep the source record's timestamps.
         Me.daErstellt_am = New SqlTypes.SqlDateTime(Now)
         Me.daMutiert_am = New SqlTypes.SqlDateTime(Now)
@@ -98,7 +98,7 @@ Public Class Plattform_Berechtigung
         Me.Insert()
         Call conn.CloseConnection(True)
         Neuer_Datensatz = True
-        Return CInt(newkeynr)
+        Return CInt(NeuerKey)
     End Function
     Public Function Delete_Data(Optional Basenr As Integer = 0) As Integer
         If Basenr <> 0 Then

@@ -114,7 +114,7 @@ Public Class Server
     ''' Inserts a new record under a fresh key, optionally loading Basenr first as the source.
     ''' </summary>
     Public Function Create_Copy(Optional ByVal Basenr As Integer = 0) As Integer
-        Dim nummer As Long
+        Dim NeuerKey As Long
 
         ' With Basenr 0 the values already held in the object are copied, so a prior Get_Data or
         ' Add_New decides the source.
@@ -122,20 +122,20 @@ Public Class Server
             Get_Data(Basenr)
         End If
 
-        Dim loKeyTab As New _DataClass.DB.clsMyKey_Tabelle
-        loKeyTab.cpMainConnectionProvider = conn
+        Dim KeyTabelle As New _DataClass.DB.clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
         ' The key is fetched before the Insert so the new row can carry it; both Create_Copy and
         ' Add_New use the "Server" key sequence.
-        nummer = loKeyTab.get_dbkey("Server")
+        NeuerKey = KeyTabelle.get_dbkey("Server")
 
-        loKeyTab.Dispose()
+        KeyTabelle.Dispose()
 
         cpMainConnectionProvider = conn
 
         ' Only the key, both timestamps and the Mutierer are replaced; every other field keeps the
         ' source values.
         With Me
-            .iServerNr = New System.Data.SqlTypes.SqlInt32(nummer)
+            .iServerNr = New System.Data.SqlTypes.SqlInt32(NeuerKey)
             .daErstellt_am = New System.Data.SqlTypes.SqlDateTime(Now)
             .daMutiert_am = New System.Data.SqlTypes.SqlDateTime(Now)
             .iMutierer = New System.Data.SqlTypes.SqlInt32(Mitarbeiternr)
@@ -146,7 +146,7 @@ Public Class Server
 
         Neuer_Datensatz = True
         ' CInt throws an OverflowException if the key from get_dbkey is above 2147483647.
-        Return CInt(nummer)
+        Return CInt(NeuerKey)
     End Function
 
     ''' <summary>
@@ -199,19 +199,19 @@ Public Class Server
     ''' Inserts a blank active record under a fresh key and returns that key.
     ''' </summary>
     Public Function Add_New() As Integer
-        Dim nummer As Long
+        Dim NeuerKey As Long
 
-        Dim loKeyTab As New _DataClass.DB.clsMyKey_Tabelle
-        loKeyTab.cpMainConnectionProvider = conn
-        nummer = loKeyTab.get_dbkey("Server")
+        Dim KeyTabelle As New _DataClass.DB.clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
+        NeuerKey = KeyTabelle.get_dbkey("Server")
 
-        loKeyTab.Dispose()
+        KeyTabelle.Dispose()
 
 
         ' Defaults for an empty record: blank texts, Sequenz 1 and active. The row is inserted
         ' right away, so it exists in the table before the user edits it.
         With Me
-            .iServerNr = New System.Data.SqlTypes.SqlInt32(nummer)
+            .iServerNr = New System.Data.SqlTypes.SqlInt32(NeuerKey)
             .sBeschreibung = New System.Data.SqlTypes.SqlString("")
             .sBezeichnung = New System.Data.SqlTypes.SqlString("")
             .iSequenz = New System.Data.SqlTypes.SqlInt32(1)
@@ -231,7 +231,7 @@ Public Class Server
         ' Delete set it back to False.
         Neuer_Datensatz = True
 
-        Return CInt(nummer)
+        Return CInt(NeuerKey)
 
     End Function
 

@@ -88,20 +88,20 @@ Public Class VerwaltungDurch
             Get_Data(Basenr)
         End If
 
-        Dim am As DB.clsMyKey_Tabelle = New DB.clsMyKey_Tabelle
-        Dim myVal As Long
+        Dim KeyTabelle As DB.clsMyKey_Tabelle = New DB.clsMyKey_Tabelle
+        Dim NeuerKey As Long
 
-        am.cpMainConnectionProvider = conn
+        KeyTabelle.cpMainConnectionProvider = conn
         ' The key name must match this table's entry in the key table, or keys would come from
         ' another sequence.
-        myVal = am.get_dbkey("Verwaltung_Durch")
-        am.Dispose()
+        NeuerKey = KeyTabelle.get_dbkey("Verwaltung_Durch")
+        KeyTabelle.Dispose()
 
         Me.cpMainConnectionProvider = conn
 
         ' The fresh key replaces the loaded one, so Insert writes a separate row. The creation
         ' date is reset as well.
-        Me.iVerwaltung_durchNr = myVal
+        Me.iVerwaltung_durchNr = NeuerKey
         Me.daErstellt_am = Now
         Me.daMutiert_am = Now
         Me.iMutierer = Mitarbeiternr
@@ -109,7 +109,7 @@ Public Class VerwaltungDurch
         Me.Insert()
         conn.CloseConnection(True)
         Neuer_Datensatz = True
-        Return CInt(myVal)
+        Return CInt(NeuerKey)
     End Function
 
     Public Function Delete_Data(Optional ByVal Basenr As Integer = 0) As Integer
@@ -154,14 +154,14 @@ Public Class VerwaltungDurch
     ''' </summary>
     Public Function Add_New() As Integer
         '------------------------------------------------------
-        Dim am As DB.clsMyKey_Tabelle = New DB.clsMyKey_Tabelle
-        Dim myVal As Long
+        Dim KeyTabelle As DB.clsMyKey_Tabelle = New DB.clsMyKey_Tabelle
+        Dim NeuerKey As Long
 
-        am.cpMainConnectionProvider = conn
-        myVal = am.get_dbkey("Verwaltung_Durch")
-        am.Dispose()
+        KeyTabelle.cpMainConnectionProvider = conn
+        NeuerKey = KeyTabelle.get_dbkey("Verwaltung_Durch")
+        KeyTabelle.Dispose()
 
-        iVerwaltung_durchNr = myVal
+        iVerwaltung_durchNr = NeuerKey
         sBeschreibung = ""
         sBezeichnung = ""
         iSequenz = 0
@@ -178,7 +178,7 @@ Public Class VerwaltungDurch
         conn.CloseConnection(True)
 
         Neuer_Datensatz = True
-        Return CInt(myVal)
+        Return CInt(NeuerKey)
     End Function
 
 

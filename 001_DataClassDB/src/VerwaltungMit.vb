@@ -87,19 +87,19 @@ Public Class VerwaltungMit
             Get_Data(Basenr)
         End If
 
-        Dim am As DB.clsMyKey_Tabelle = New DB.clsMyKey_Tabelle
-        Dim myVal As Long
+        Dim KeyTabelle As DB.clsMyKey_Tabelle = New DB.clsMyKey_Tabelle
+        Dim NeuerKey As Long
 
-        am.cpMainConnectionProvider = conn
+        KeyTabelle.cpMainConnectionProvider = conn
         ' The key name must match this table's entry in the key table.
-        myVal = am.get_dbkey("Verwaltung_Mit")
-        am.Dispose()
+        NeuerKey = KeyTabelle.get_dbkey("Verwaltung_Mit")
+        KeyTabelle.Dispose()
 
         Me.cpMainConnectionProvider = conn
 
         ' The new key replaces the loaded one, so the copy becomes its own row with a fresh
         ' creation date.
-        Me.iVerwaltung_mitNr = myVal
+        Me.iVerwaltung_mitNr = NeuerKey
         Me.daErstellt_am = Now
         Me.daMutiert_am = Now
         Me.iMutierer = Mitarbeiternr
@@ -107,7 +107,7 @@ Public Class VerwaltungMit
         Me.Insert()
         conn.CloseConnection(True)
         Neuer_Datensatz = True
-        Return CInt(myVal)
+        Return CInt(NeuerKey)
     End Function
 
     Public Function Delete_Data(Optional ByVal Basenr As Integer = 0) As Integer
@@ -151,14 +151,14 @@ Public Class VerwaltungMit
     ''' </summary>
     Public Function Add_New() As Integer
         '------------------------------------------------------
-        Dim am As DB.clsMyKey_Tabelle = New DB.clsMyKey_Tabelle
-        Dim myVal As Long
+        Dim KeyTabelle As DB.clsMyKey_Tabelle = New DB.clsMyKey_Tabelle
+        Dim NeuerKey As Long
 
-        am.cpMainConnectionProvider = conn
-        myVal = am.get_dbkey("Verwaltung_Mit")
-        am.Dispose()
+        KeyTabelle.cpMainConnectionProvider = conn
+        NeuerKey = KeyTabelle.get_dbkey("Verwaltung_Mit")
+        KeyTabelle.Dispose()
 
-        iVerwaltung_mitNr = myVal
+        iVerwaltung_mitNr = NeuerKey
         sBeschreibung = ""
         sBezeichnung = ""
         iSequenz = 0
@@ -175,7 +175,7 @@ Public Class VerwaltungMit
         conn.CloseConnection(True)
 
         Neuer_Datensatz = True
-        Return CInt(myVal)
+        Return CInt(NeuerKey)
     End Function
 
 

@@ -87,14 +87,14 @@ Public Class Verwaltung_Durch_Plattform
 		If Basenr <> 0 Then
 			Get_Data(Basenr)
 		End If
-		Dim lng As Long
-		Dim clKey As New DB.clsMyKey_Tabelle
-		clKey.cpMainConnectionProvider = conn
-		lng = clKey.get_dbkey("Verwaltung_Durch_Plattform")
-		clKey.Dispose()
+		Dim NeuerKey As Long
+		Dim KeyTabelle As New DB.clsMyKey_Tabelle
+		KeyTabelle.cpMainConnectionProvider = conn
+		NeuerKey = KeyTabelle.get_dbkey("Verwaltung_Durch_Plattform")
+		KeyTabelle.Dispose()
 		Me.cpMainConnectionProvider = conn
 
-		Me.iVerwaltung_Durch_PlattformNr = lng
+		Me.iVerwaltung_Durch_PlattformNr = NeuerKey
 		Me.daErstellt_am = Now()
 		Me.daMutiert_am = Now()
 		Me.iMutierer = Mitarbeiternr
@@ -103,7 +103,7 @@ Public Class Verwaltung_Durch_Plattform
 		conn.CloseConnection(True)
 		Neuer_Datensatz = True
 
-		Return lng
+		Return NeuerKey
 	End Function
 
 	''' <summary>

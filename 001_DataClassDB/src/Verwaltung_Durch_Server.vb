@@ -91,14 +91,14 @@ Public Class Verwaltung_Durch_Server
         If Basenr <> 0 Then
             Get_Data(Basenr)
         End If
-        Dim lng As Long
-        Dim clKey As New DB.clsMyKey_Tabelle
-        clKey.cpMainConnectionProvider = conn
-        lng = clKey.get_dbkey("Verwaltung_Durch_Server")
-        clKey.Dispose()
+        Dim NeuerKey As Long
+        Dim KeyTabelle As New DB.clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
+        NeuerKey = KeyTabelle.get_dbkey("Verwaltung_Durch_Server")
+        KeyTabelle.Dispose()
         Me.cpMainConnectionProvider = conn
 
-        Me.iVerwaltung_Durch_ServerNr = lng
+        Me.iVerwaltung_Durch_ServerNr = NeuerKey
         Me.daErstellt_am = Now()
         Me.daMutiert_am = Now()
         Me.iMutierer = Mitarbeiternr
@@ -107,7 +107,7 @@ Public Class Verwaltung_Durch_Server
         conn.CloseConnection(True)
         Neuer_Datensatz = True
 
-        Return lng
+        Return NeuerKey
     End Function
 
     ''' <summary>

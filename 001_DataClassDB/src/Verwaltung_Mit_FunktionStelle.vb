@@ -114,17 +114,17 @@ Public Class Verwaltung_Mit_FunktionStelle
             Get_Data(Basenr)
         End If
 
-        Dim MyKey As New DB.clsMyKey_Tabelle
-        MyKey.cpMainConnectionProvider = conn
+        Dim KeyTabelle As New DB.clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
         ' The new number is drawn from the key table under the name
         ' "Verwaltung_Mit_FunktionStelle".
-        Dim nr As Long = MyKey.get_dbkey("Verwaltung_Mit_FunktionStelle")
+        Dim NeuerKey As Long = KeyTabelle.get_dbkey("Verwaltung_Mit_FunktionStelle")
 
-        MyKey.Dispose()
+        KeyTabelle.Dispose()
         cpMainConnectionProvider = conn
 
         With Me
-            .iVerwaltung_Mit_FunktionStelleNr = nr
+            .iVerwaltung_Mit_FunktionStelleNr = NeuerKey
             .daErstellt_am = DateAndTime.Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr
@@ -136,7 +136,7 @@ Public Class Verwaltung_Mit_FunktionStelle
             Neuer_Datensatz = True
         End With
 
-        Return nr
+        Return NeuerKey
     End Function
 
     Function Delete_Data(Optional Basenr As Integer = 0) As Integer

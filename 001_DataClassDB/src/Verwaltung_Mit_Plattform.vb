@@ -114,16 +114,16 @@ Public Class Verwaltung_Mit_Plattform
             Get_Data(Basenr)
         End If
 
-        Dim MyKey As New DB.clsMyKey_Tabelle
-        MyKey.cpMainConnectionProvider = conn
+        Dim KeyTabelle As New DB.clsMyKey_Tabelle
+        KeyTabelle.cpMainConnectionProvider = conn
         ' The new number comes from the key table under the name "Verwaltung_Mit_Plattform".
-        Dim nr As Long = MyKey.get_dbkey("Verwaltung_Mit_Plattform")
+        Dim NeuerKey As Long = KeyTabelle.get_dbkey("Verwaltung_Mit_Plattform")
 
-        MyKey.Dispose()
+        KeyTabelle.Dispose()
         cpMainConnectionProvider = conn
 
         With Me
-            .iVerwaltung_Mit_PlattformNr = nr
+            .iVerwaltung_Mit_PlattformNr = NeuerKey
             .daErstellt_am = DateAndTime.Now
             .daMutiert_am = Now
             .iMutierer = Mitarbeiternr
@@ -135,7 +135,7 @@ Public Class Verwaltung_Mit_Plattform
             Neuer_Datensatz = True
         End With
 
-        Return nr
+        Return NeuerKey
     End Function
 
     Function Delete_Data(Optional Basenr As Integer = 0) As Integer

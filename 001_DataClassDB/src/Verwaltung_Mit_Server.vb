@@ -88,18 +88,18 @@ Public Class Verwaltung_Mit_Server
             Get_Data(Basenr)
         End If
 
-        Dim am As DB.clsMyKey_Tabelle = New DB.clsMyKey_Tabelle
-        Dim myVal As Long
+        Dim KeyTabelle As DB.clsMyKey_Tabelle = New DB.clsMyKey_Tabelle
+        Dim NeuerKey As Long
 
-        am.cpMainConnectionProvider = conn
+        KeyTabelle.cpMainConnectionProvider = conn
         ' The key comes from the key table under this table's name and is returned through CInt,
         ' which throws OverflowException above Integer.MaxValue.
-        myVal = am.get_dbkey("Verwaltung_Mit_Server")
-        am.Dispose()
+        NeuerKey = KeyTabelle.get_dbkey("Verwaltung_Mit_Server")
+        KeyTabelle.Dispose()
 
         Me.cpMainConnectionProvider = conn
 
-        Me.iVerwaltung_Mit_ServerNr = myVal
+        Me.iVerwaltung_Mit_ServerNr = NeuerKey
         Me.daErstellt_am = Now
         Me.daMutiert_am = Now
         Me.iMutierer = Mitarbeiternr
@@ -107,7 +107,7 @@ Public Class Verwaltung_Mit_Server
         Me.Insert()
         conn.CloseConnection(True)
         Neuer_Datensatz = True
-        Return CInt(myVal)
+        Return CInt(NeuerKey)
     End Function
 
     Public Function Delete_Data(Optional ByVal Basenr As Integer = 0) As Integer

@@ -293,15 +293,13 @@ Public Class DataClass
         dtziel.Columns.Add("Zusatz", System.Type.GetType("System.String"))
 
         ' Aufbau des Quellobjekts
-        Dim objobj
-        ' Placeholder only; CreateNew replaces it through ByRef.
-        objobj = New Object
-        CreateNew("_DataClass.DB." & Type, objobj)
+        Dim quellobjekt
+        CreateNew("_DataClass.DB." & Type, quellobjekt)
 
         ' Late-bound: get_data, Get_Keyvalue, sbezeichnung, sbeschreibung, sFunktionsstelle,
         ' stgnummer and sname are resolved at run time on the class that Type names. A class
         ' without them raises MissingMemberException.
-        objobj.get_data(Keyvalue)
+        quellobjekt.get_data(Keyvalue)
         dtquelle = Get_Data_BezExcelExport(Type, Keyvalue)
         ' Durchlaufen der Bezierungstabelle
         For Each item In dtquelle.Rows
@@ -313,9 +311,9 @@ Public Class DataClass
             drziel("Beschreibung") = item("Beschreibung")
             drziel("Sequenz") = item("Sequenz")
             drziel("Typ") = item("Typ")
-            drziel("Key") = objobj.Get_Keyvalue
-            drziel("M_Bezeichnung") = objobj.sbezeichnung.ToString
-            drziel("M_Beschreibung") = objobj.sbeschreibung.ToString
+            drziel("Key") = quellobjekt.Get_Keyvalue
+            drziel("M_Bezeichnung") = quellobjekt.sbezeichnung.ToString
+            drziel("M_Beschreibung") = quellobjekt.sbeschreibung.ToString
             ' Not every relation procedure returns a Zusatz column. Reading a missing column
             ' throws, and the empty Catch leaves the cell DBNull.
             Try
@@ -330,15 +328,15 @@ Public Class DataClass
                 ' Int32 when it is stored.
                 Case Struktur_Selectiontype.Organisation
                     ' Hier muss die Funktionsstellennummer ausgegeben werden
-                    drziel("Funktionsnummer") = objobj.sFunktionsstelle.ToString
+                    drziel("Funktionsnummer") = quellobjekt.sFunktionsstelle.ToString
                 Case Struktur_Selectiontype.Berechtigung
                     ' Keine weiteren Informationen erforderlich
                 Case Struktur_Selectiontype.Plattform
                     ' keine weiteren Informationen notwendig
                 Case Struktur_Selectiontype.Personal
                     ' Hier muss die Personalnummer ausgegeben werden
-                    drziel("UserID") = objobj.stgnummer.ToString
-                    drziel("Name") = objobj.sname.ToString
+                    drziel("UserID") = quellobjekt.stgnummer.ToString
+                    drziel("Name") = quellobjekt.sname.ToString
                 Case Struktur_Selectiontype.Server
                     ' keine weiteren Informationen notwendig
                 Case Struktur_Selectiontype.Verwaltungdurch
