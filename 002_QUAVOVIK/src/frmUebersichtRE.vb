@@ -489,8 +489,8 @@ Public Class frmUebersichtRE
         '------------------ If a child is selected and someone push AddChild we need to change Selected Node to Parent
         Try
             ' The menu acts on the node the mouse last entered, as recorded by NodeMouseEnter,
-            ' rather than on the earlier selection. If this fails, the old selection stays.
-            TreeStruktur.SelectedNode = contextnode
+            ' rather than on the earlier selection. Without one, or if this fails, the old selection stays.
+            If contextnode IsNot Nothing Then TreeStruktur.SelectedNode = contextnode
         Catch
         End Try
         '------------------ Rename der tree Buttons je nach anzahl selectierte knoten

@@ -459,6 +459,12 @@ Namespace C1.Win.C1TrueDBGrid
             Filter_Lage()
         End Sub
 
+        ' Hiding or showing a column moves the columns beside it.
+        Protected Overrides Sub OnColumnStateChanged(e As DataGridViewColumnStateChangedEventArgs)
+            MyBase.OnColumnStateChanged(e)
+            Filter_Lage()
+        End Sub
+
         Protected Overrides Sub OnScroll(e As ScrollEventArgs)
             MyBase.OnScroll(e)
             Filter_Lage()

@@ -76,6 +76,11 @@ Public Class UebersichtTests
     Public Sub The_context_menu_offers_delete_on_a_record_but_not_on_its_type_root()
         Dim key = Neuer_Datensatz("server", "Kontext")
         Oeffnen()
+        ' Before the mouse has entered a node, the menu acts on the selected node.
+        re.TreeStruktur.SelectedNode = Finde(re.TreeStruktur.Nodes, key)
+        Ereignis(re.ctxMenuTree, "OnOpening", New ComponentModel.CancelEventArgs)
+        Assert.Equal(key.ToString, re.TreeStruktur.SelectedNode.Tag.ToString)
+        Assert.True(re.ElementLöschenToolStripMenuItem.Enabled)
         For Each fall In {New With {.Knoten = CObj("Server"), .Loeschen = False}, New With {.Knoten = CObj(key), .Loeschen = True}}
             Dim node = Finde(re.TreeStruktur.Nodes, fall.Knoten)
             node.EnsureVisible()
